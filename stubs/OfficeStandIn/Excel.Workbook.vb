@@ -102,7 +102,8 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        ''' <summary>A new sheet before Before, after After, or before the active sheet; it becomes the active sheet.</summary>
+        ''' <summary>A new sheet before Before, after After, or before the active sheet; it becomes the
+        ''' active sheet (Activate is what raises SheetActivate).</summary>
         Public Function Add(Optional Before As Object = Nothing, Optional After As Object = Nothing) As Worksheet
             Dim n = List.Count + 1
             While List.Any(Function(s) String.Equals(s.Name, "Sheet" & n, StringComparison.OrdinalIgnoreCase))
@@ -113,7 +114,7 @@ Namespace Microsoft.Office.Interop.Excel
             If Before IsNot Nothing Then position = List.IndexOf(DirectCast(Before, Worksheet))
             If After IsNot Nothing Then position = List.IndexOf(DirectCast(After, Worksheet)) + 1
             List.Insert(position, sheet)
-            sheet.Activate()
+            book.CurrentSheet = sheet
             Return sheet
         End Function
 
@@ -146,7 +147,6 @@ Namespace Microsoft.Office.Interop.Excel
 
         Private ReadOnly book As Workbook
         Private ReadOnly code As String
-        Private visibility As XlSheetVisibility = XlSheetVisibility.xlSheetVisible
         Friend ReadOnly Store As New Dictionary(Of Long, CellData)
         Friend ReadOnly RowFormats As New Dictionary(Of Integer, String)
         Friend ReadOnly ColumnFormats As New Dictionary(Of Integer, String)
@@ -156,6 +156,7 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Sub New(book As Workbook, name As String, codeName As String)
             Me.book = book
             Me.Name = name
+            Visible = XlSheetVisibility.xlSheetVisible
             code = codeName
         End Sub
 
@@ -180,21 +181,7 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        ''' <summary>Hiding the active sheet makes the nearest visible sheet active, as Excel does.</summary>
         Public Property Visible As XlSheetVisibility
-            Get
-                Return visibility
-            End Get
-            Set(value As XlSheetVisibility)
-                visibility = value
-                If value <> XlSheetVisibility.xlSheetVisible AndAlso book.CurrentSheet Is Me AndAlso book.Application.ActiveWorkbook Is book Then
-                    Dim sheets = book.Worksheets.List
-                    Dim other = sheets.Take(Index - 1).LastOrDefault(Function(s) s.Visible = XlSheetVisibility.xlSheetVisible)
-                    If other Is Nothing Then other = sheets.Skip(Index).FirstOrDefault(Function(s) s.Visible = XlSheetVisibility.xlSheetVisible)
-                    If other IsNot Nothing Then other.Activate()
-                End If
-            End Set
-        End Property
 
         Public ReadOnly Property Cells As Range
             Get

@@ -74,7 +74,9 @@ Partial Public Class Ribbon1
                     Else
                         If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 3).Value <> "" Then
                             Globals.Ribbons.Ribbon1.ColumnRange = Globals.ThisAddIn.Application.Range("'" & Globals.Ribbons.Ribbon1.ActvSheet.Name & "'!" & Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 3).Value)
-
+                        Else
+                            ' A category column left over from another sheet is not this sheet's.
+                            Globals.Ribbons.Ribbon1.ColumnRange = Nothing
                         End If
                     End If
                 End If
@@ -82,7 +84,9 @@ Partial Public Class Ribbon1
             Else
 
                 ' This sheet has no block yet, so it takes the first block whose code-name cell is
-                ' blank. Nothing is written until a data range is chosen.
+                ' blank. Nothing is written until a data range is chosen, and a category column left
+                ' over from another sheet is dropped.
+                Globals.Ribbons.Ribbon1.ColumnRange = Nothing
                 For i = 1 To 1000 Step 11
                     If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, i).Value = "" Then
                         Globals.Ribbons.Ribbon1.CategorySheetIndex = i

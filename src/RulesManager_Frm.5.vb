@@ -30,6 +30,7 @@ Partial Public Class RulesManager_Frm
                 EditRule_Btn.Enabled = False
                 DeleteRule_Btn.Enabled = True
             End If
+            UpdateButtons()
 
         End If
     End Sub
@@ -322,8 +323,8 @@ debug:
                                 vbCrLf & "If you pressed Yes all rules will be deleted but the Category Column won't be deleted.", MsgBoxStyle.YesNoCancel, "CATEGORY")
             If answer = vbYes Then
                 ' Columns are deleted right to left, so the indices of columns not yet deleted
-                ' stay the same. This clears CategorySheetIndex to CategorySheetIndex+11.
-                For ColumnIndex = Globals.Ribbons.Ribbon1.CategorySheetIndex + 11 To Globals.Ribbons.Ribbon1.CategorySheetIndex Step -1
+                ' stay the same. This clears this sheet's block, CategorySheetIndex to CategorySheetIndex+10.
+                For ColumnIndex = Globals.Ribbons.Ribbon1.CategorySheetIndex + 10 To Globals.Ribbons.Ribbon1.CategorySheetIndex Step -1
                     Globals.Ribbons.Ribbon1.SettingsSheet.Columns(ColumnIndex).delete()
                 Next ColumnIndex
                 ' Clearing these ranges means a new data range must be chosen before the next

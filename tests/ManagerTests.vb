@@ -37,4 +37,107 @@ Public Class ManagerTests
         Assert.Null(s.Settings.Range("D1").Value)
     End Sub
 
+    <Fact>
+    Public Sub The_managers_range_box_refuses_an_unlabelled_range()
+        Dim s As New Session(Data)
+        s.Sheet.Range("B1").Value = ""
+        ' With no data range yet, the range box takes the focus and asks for a range at once.
+        Using d As New Dialogs(Dialogs.Address("A1:C4"), Dialogs.Press("OK"), Dialogs.OnForm(Of CATEGORY.RulesManager_Frm)(Sub(f) f.Close()))
+            s.Click("ManageRules_Btn")
+            Assert.Equal({"Data Range should be organized And have labeled columns. Please check the data And try again!"}, d.Messages)
+        End Using
+    End Sub
+
+    ''' <summary>Ticks or unticks rules' boxes in the grid as a user does, ending each edit.</summary>
+    Private Shared Sub Tick(f As CATEGORY.RulesManager_Frm, ticked As Boolean, ParamArray rows As Integer())
+        Dim grid = Dialogs.Find(Of DataGridView)(f, "RulesGrid_Dgv")
+        For Each r In rows
+            grid.CurrentCell = grid(3, r)
+            DirectCast(grid.CurrentCell, DataGridViewCheckBoxCell).EditingCellFormattedValue = ticked
+            grid.NotifyCurrentCellDirty(True)
+            grid.EndEdit()
+        Next
+    End Sub
+
+    Private Shared Function Enabled(f As Form) As String
+        Return String.Join(",", {"EditRule_Btn", "DeleteRule_Btn", "RuleUp_Btn", "RuleDown_Btn"}.Where(Function(n) Dialogs.Find(Of Button)(f, n).Enabled))
+    End Function
+
+    <Fact>
+    Public Sub Ticking_one_rule_enables_Up_and_Down_which_change_which_rule_wins()
+        Dim s As New Session(Data)
+        s.AddCategoryColumn("A1:C4", "Group")
+        s.Rule(2, "RT1", "First", "", "Kind", "equal", "x")
+        s.Rule(3, "RT1", "Second", "", "Name", "equal", "a")
+        Dim states As New List(Of String)
+        s.Manage(Sub(f)
+                     Tick(f, True, 1)
+                     states.Add(Enabled(f))
+                     Tick(f, True, 0)
+                     states.Add(Enabled(f))
+                     Tick(f, False, 0)
+                     Dialogs.Click(f, "RuleUp_Btn")
+                     states.Add(String.Join(",", s.Column("D", 4)))
+                     Dialogs.Click(f, "RuleDown_Btn")
+                     states.Add(String.Join(",", s.Column("D", 4)))
+                     f.Close()
+                 End Sub)
+        Assert.Equal({"EditRule_Btn,DeleteRule_Btn,RuleUp_Btn,RuleDown_Btn", "DeleteRule_Btn",
+                      "Group,Second,,First", "Group,First,,First"}, states)
+        Assert.Equal({"First", "Second"}, {s.Settings.Range("B2").Value, s.Settings.Range("B3").Value})
+    End Sub
+
+    <Fact>
+    Public Sub Delete_Rule_removes_the_ticked_rules_and_moves_the_rest_up()
+        Dim s As New Session(Data)
+        s.AddCategoryColumn("A1:C4", "Group")
+        s.Rule(2, "RT1", "A", "", "Kind", "equal", "x")
+        s.Rule(3, "RT1", "B", "", "Kind", "equal", "y")
+        s.Rule(4, "RT1", "C", "", "Name", "equal", "c")
+        s.OtherRule("Rest")
+        s.Manage(Sub(f)
+                     Tick(f, True, 0, 3)
+                     Dialogs.Click(f, "DeleteRule_Btn")
+                     f.Close()
+                 End Sub)
+        Assert.Equal({"B", "C", Nothing}, {s.Settings.Range("B2").Value, s.Settings.Range("B3").Value, s.Settings.Range("B4").Value})
+        Assert.Null(s.Settings.Range("E1").Value)
+    End Sub
+
+    <Fact>
+    Public Sub Two_sheets_keep_their_own_blocks_and_Delete_after_Yes_clears_only_this_one()
+        Dim s As New Session(Data)
+        Dim first = s.Sheet
+        s.AddCategoryColumn("A1:C4", "Group")
+        Dim second = s.App.ActiveWorkbook.Worksheets.Add(After:=first)
+        second.Activate()
+        Session.Fill(second, {New Object() {"Item"}, New Object() {"p"}, New Object() {"q"}})
+        s.AddCategoryColumn("A1:A3", "Type")
+
+        first.Activate()
+        Assert.Equal("$A$1:$C$4", s.Ribbon.DataRange.Address)
+        second.Activate()
+        Assert.Equal("$A$1:$A$3", s.Ribbon.DataRange.Address)
+        Assert.Equal({"Sheet1", "$A$1:$C$4", "Group", "$D$1:$D$4"}, s.Block())
+        Assert.Equal(second.CodeName, s.Settings.Range("L1").Value)
+
+        first.Activate()
+        Using d As New Dialogs(Dialogs.Press("Yes"))
+            s.Manage(Sub(f) Dialogs.Click(f, "Delete_Btn"))
+        End Using
+        Assert.Equal({second.CodeName, "$A$1:$A$3", "Type", "$B$1:$B$3"}, s.Block())
+    End Sub
+
+    <Fact>
+    Public Sub Reapply_after_a_data_change_rewrites_the_column_and_disables_itself()
+        Dim s As New Session(Data)
+        s.AddCategoryColumn("A1:C4", "Group")
+        s.Rule(2, "RT1", "X", "", "Kind", "equal", "x")
+        s.Click("Reapply_Btn")
+        s.Sheet.Range("B3").Value = "x"
+        s.Click("Reapply_Btn")
+        Assert.Equal("Group,X,X,X", String.Join(",", s.Column("D", 4)))
+        Assert.False(s.Button("Reapply_Btn").Enabled)
+    End Sub
+
 End Class

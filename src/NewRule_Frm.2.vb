@@ -603,7 +603,7 @@ Nxt:
 
 #End Region
 
-    Private Sub NewRule_Frm_FormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub NewRule_Frm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         On Error Resume Next
         Dim TimeOutFrm As New RulesManager_Frm
         ' With an owner, the hidden owner is shown again. Otherwise a new rules manager is opened

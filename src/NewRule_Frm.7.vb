@@ -8,7 +8,7 @@ Partial Public Class NewRule_Frm
         Close()
     End Sub
 
-    Private Sub NewRule_Frm_Load(sender As Object, e As EventArgs)
+    Private Sub NewRule_Frm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         On Error Resume Next
 
@@ -178,7 +178,7 @@ Partial Public Class NewRule_Frm
 
     ' TYPE 4 ITEMS
 
-    Private Sub RT4Equals_Txt_TextChanged(sender As Object, e As EventArgs)
+    Private Sub RT4Equals_Txt_TextChanged(sender As Object, e As EventArgs) Handles RT4Value_Txt.TextChanged
 
         On Error Resume Next
 
@@ -390,7 +390,7 @@ hide:
         End If
     End Sub
 
-    Private Sub NewRule_Frm_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub NewRule_Frm_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         On Error Resume Next
         Dim x As Integer

@@ -7,6 +7,7 @@ Friend Class Dialogs
 
     Private ReadOnly answers As New Queue(Of Answer)
     Private ReadOnly handled As New HashSet(Of Form)
+    Private ReadOnly acting As New List(Of Form)
     Private ReadOnly timer As New Timer() With {.Interval = 50}
     Public ReadOnly Messages As New List(Of String)
 
@@ -33,8 +34,10 @@ Friend Class Dialogs
     ''' next one while it waits.</summary>
     Private Sub Tick(sender As Object, e As EventArgs)
         If answers.Count = 0 Then Exit Sub
+        ' A dialog taken once can be taken again after it has been hidden and shown again.
+        handled.RemoveWhere(Function(f) Not f.Visible)
         Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso Not handled.Contains(f))
-        If top Is Nothing OrElse Not answers.Peek().Takes(top) Then Exit Sub
+        If top Is Nothing OrElse acting.Contains(top) OrElse Not answers.Peek().Takes(top) Then Exit Sub
         ' The Rules Manager is left alone while its rules run (their progress bars let this timer in).
         If top.Controls.Find("Progress_Pnl", True).Any(Function(c) c.Visible) Then Exit Sub
         Dim answer = answers.Dequeue()
@@ -43,12 +46,28 @@ Friend Class Dialogs
             Dim text = top.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Messages.Add(CStr(text.GetValue(top)))
         End If
-        answer.Act(top)
+        ' Posted, so that this timer is free to answer the dialogs the act opens; a dialog whose act
+        ' is still running (it waits on a dialog it opened) is not taken again until the act ends.
+        top.BeginInvoke(New MethodInvoker(Sub()
+                                              acting.Add(top)
+                                              Try
+                                                  answer.Act(top)
+                                              Catch ex As Exception
+                                                  Failure = If(Failure, ex)
+                                                  top.Close()
+                                              Finally
+                                                  acting.Remove(top)
+                                              End Try
+                                          End Sub))
     End Sub
+
+    ''' <summary>The first failure of an answer, which closes its dialog and fails the test.</summary>
+    Public Failure As Exception
 
     Public Sub Dispose() Implements IDisposable.Dispose
         timer.Stop()
         timer.Dispose()
+        If Failure IsNot Nothing Then Throw New Exception("An answer failed", Failure)
     End Sub
 
     ''' <summary>Types an address into Excel's input box and presses OK.</summary>

@@ -49,7 +49,7 @@ Public Class ManagerTests
     End Sub
 
     ''' <summary>Ticks or unticks rules' boxes in the grid as a user does, ending each edit.</summary>
-    Private Shared Sub Tick(f As CATEGORY.RulesManager_Frm, ticked As Boolean, ParamArray rows As Integer())
+    Friend Shared Sub Tick(f As CATEGORY.RulesManager_Frm, ticked As Boolean, ParamArray rows As Integer())
         Dim grid = Dialogs.Find(Of DataGridView)(f, "RulesGrid_Dgv")
         For Each r In rows
             grid.CurrentCell = grid(3, r)

@@ -18,6 +18,12 @@ Public Module Runner
                     Select t, m
         For Each test In tests
             Dim name = test.t.Name & "." & test.m.Name
+            ' A test left waiting on a dialog nobody answers ends the run instead of hanging it.
+            Dim watchdog As New Threading.Timer(Sub()
+                                                    Console.WriteLine("FAIL " & name & ": still waiting after 120 s")
+                                                    Console.WriteLine(passed & " passed, " & (failed + 1) & " failed")
+                                                    Environment.Exit(1)
+                                                End Sub, Nothing, 120000, Threading.Timeout.Infinite)
             Try
                 test.m.Invoke(Activator.CreateInstance(test.t), Nothing)
                 passed += 1
@@ -26,6 +32,7 @@ Public Module Runner
                 failed += 1
                 Console.WriteLine("FAIL " & name & ": " & ex.InnerException.ToString())
             End Try
+            watchdog.Dispose()
         Next
         Console.WriteLine(passed & " passed, " & failed & " failed")
         Return If(failed = 0 AndAlso passed > 0, 0, 1)

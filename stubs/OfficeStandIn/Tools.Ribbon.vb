@@ -105,9 +105,9 @@ Namespace Microsoft.Office.Tools.Ribbon
         Public Property ShowLabel As Boolean = True
         Public Property ControlSize As Global.Microsoft.Office.Core.RibbonControlSize
 
-        ''' <summary>What Office does when the user clicks the button.</summary>
+        ''' <summary>What Office does when the user clicks the button; a disabled button takes no click.</summary>
         Public Sub PerformClick()
-            RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
+            If Enabled Then RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
         End Sub
     End Class
 

@@ -133,7 +133,6 @@ Public Class ManagerTests
         Dim s As New Session(Data)
         s.AddCategoryColumn("A1:C4", "Group")
         s.Rule(2, "RT1", "X", "", "Kind", "equal", "x")
-        s.Click("Reapply_Btn")
         s.Sheet.Range("B3").Value = "x"
         s.Click("Reapply_Btn")
         Assert.Equal("Group,X,X,X", String.Join(",", s.Column("D", 4)))

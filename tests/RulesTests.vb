@@ -16,11 +16,12 @@ Public Class RulesTests
         Return s
     End Function
 
-    ''' <summary>Each rule alone, run by Reapply: the rows it names "Hit" (1-based data rows).</summary>
+    ''' <summary>Each rule alone, run by listing it in the Rules Manager: the rows it names "Hit"
+    ''' (1-based data rows).</summary>
     Private Shared Sub AssertMatches(s As Session, cases As IEnumerable(Of Tuple(Of Object(), String)))
         For Each c In cases
             s.Rule(2, c.Item1)
-            s.Click("Reapply_Btn")
+            s.Manage(Sub(f) f.Close())
             Dim hits = Enumerable.Range(1, 4).Where(Function(r) s.Sheet.Cells(r + 1, 6).Text = "Hit")
             Assert.True(c.Item2 = String.Join(",", hits), String.Join("|", c.Item1) & " gave " & String.Join(",", hits))
         Next
@@ -112,6 +113,7 @@ Public Class RulesTests
             New Object() {"RT4", "Hit", "", "Qty", "Price", "Operator", "/", "less than", "1"}, "3"))
     End Sub
 
+    ''' <summary>The last case's lookup book is not open: it is opened from its folder.</summary>
     <Fact>
     Public Sub Lookup_rules_find_the_value_in_the_lookup_range()
         Dim s = Categorised()
@@ -124,7 +126,9 @@ Public Class RulesTests
             New Object() {"RT5", "Hit", "", "Name", "can be found", "", "", "", book, prices.CodeName, "$A$1:$B$4"}, "1,2",
             New Object() {"RT5", "Hit", "", "Name", "cannot be found", "", "", "", book, prices.CodeName, "$A$1:$B$4"}, "3,4",
             New Object() {"RT5", "Hit", "", "Name", "is greater than", "Value", "3.5", "", book, prices.CodeName, "$A$1:$B$4"}, "2",
-            New Object() {"RT5", "Hit", "", "Name", "is less than", "Column2", "Qty", "", book, prices.CodeName, "$A$1:$B$4"}, "1,2"))
+            New Object() {"RT5", "Hit", "", "Name", "is less than", "Column2", "Qty", "", book, prices.CodeName, "$A$1:$B$4"}, "1,2",
+            New Object() {"RT5", "Hit", "", "Name", "cannot be found", "", "", StartTests.SampleFolder(), "sample.xlsx", "Sheet2", "$A$1:$B$5"}, "1,2,3,4"))
+        Assert.Equal("Book1", s.App.ActiveWorkbook.Name)
     End Sub
 
     <Fact>

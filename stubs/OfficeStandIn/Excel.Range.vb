@@ -218,7 +218,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' <summary>What a cell holds when it is given this value: text that reads as a number or a date
         ''' becomes one unless the format is text ("@"); empty text empties the cell.</summary>
-        Public Shared Function Typed(value As Object, format As String) As Object
+        Friend Shared Function Typed(value As Object, format As String) As Object
             If value Is Nothing Then Return Nothing
             If TypeOf value Is Date OrElse TypeOf value Is Boolean OrElse TypeOf value Is Double Then Return value
             If TypeOf value Is String Then

@@ -25,12 +25,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public ReadOnly Property Parent As Object
-            Get
-                Return app
-            End Get
-        End Property
-
         Public ReadOnly Property Name As String
             Get
                 Return bookName

@@ -9,7 +9,6 @@ Namespace Microsoft.Office.Tools
     Public MustInherit Class AddInBase
 
         Public Event Startup As EventHandler
-        Public Event Shutdown As EventHandler
 
         Private ReadOnly appFactory As Excel.ApplicationFactory
         Private ReadOnly hostApplication As Global.Microsoft.Office.Interop.Excel.Application
@@ -53,10 +52,6 @@ Namespace Microsoft.Office.Tools
                 r.OnLoad()
             Next
             RaiseEvent Startup(Me, EventArgs.Empty)
-        End Sub
-
-        Public Sub [Stop]()
-            RaiseEvent Shutdown(Me, EventArgs.Empty)
         End Sub
 
     End Class

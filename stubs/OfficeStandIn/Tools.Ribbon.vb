@@ -11,12 +11,6 @@ Namespace Microsoft.Office.Tools.Ribbon
 
     Public Class RibbonControlEventArgs
         Inherits EventArgs
-
-        Public Sub New(control As RibbonControl)
-            Me.Control = control
-        End Sub
-
-        Public ReadOnly Property Control As RibbonControl
     End Class
 
     ''' <summary>Makes the ribbon's controls and keeps every ribbon built on it.</summary>
@@ -107,7 +101,7 @@ Namespace Microsoft.Office.Tools.Ribbon
 
         ''' <summary>What Office does when the user clicks the button; a disabled button takes no click.</summary>
         Public Sub PerformClick()
-            If Enabled Then RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
+            If Enabled Then RaiseEvent Click(Me, New RibbonControlEventArgs())
         End Sub
     End Class
 

@@ -265,5 +265,7 @@ PopulateGrid_a:
             RulesValidation()
         End If
         Apply_Btn.Enabled = True
+        ' The rebuilt list has no ticks, so the rule buttons follow that.
+        UpdateButtons()
     End Sub
 End Class

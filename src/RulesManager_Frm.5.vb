@@ -118,8 +118,9 @@ Partial Public Class RulesManager_Frm
             End If
         Next Checkbox
 
-        ' Sheet rows 2 to RowCount+1 hold the grid's rules. For each row, the first blank rule row
-        ' gets that row's 11 cells copied into it, and the source row is then blanked.
+        ' Sheet rows 2 to RowCount+1 hold the grid's rules. Each row moves up into the first blank
+        ' rule row above it (its 11 cells copied, the source row then blanked), so the rules keep
+        ' their order.
         For Column = 2 To RulesGrid_Dgv.Rows.Count - 1 + 2
             For Rule = 2 To RulesGrid_Dgv.Rows.Count - 1 + 2
                 If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(Rule, Globals.Ribbons.Ribbon1.CategorySheetIndex).Value = "" Then
@@ -129,9 +130,9 @@ Partial Public Class RulesManager_Frm
             Next Rule
 
 100:
-            ' nEndRule is zero only until a blank row has been found. After that, a pass that
-            ' finds no blank row reuses the previous pass's row.
-            If nEndRule Then
+            ' nEndRule is zero only until a blank row has been found. A row never moves down into
+            ' a blank row below it.
+            If nEndRule > 0 And nEndRule < Column Then
                 For ColumnIndex = Globals.Ribbons.Ribbon1.CategorySheetIndex To Globals.Ribbons.Ribbon1.CategorySheetIndex + 10  'Loop through the columns
                     Globals.Ribbons.Ribbon1.SettingsSheet.Cells(nEndRule, ColumnIndex).Value = Globals.Ribbons.Ribbon1.SettingsSheet.Cells(Column, ColumnIndex).Value
                     Globals.Ribbons.Ribbon1.SettingsSheet.Cells(Column, ColumnIndex).Value = ""
@@ -197,9 +198,10 @@ Partial Public Class RulesManager_Frm
 
         If Globals.Ribbons.Ribbon1.SettingsSheet Is Nothing Then
         Else
-            ' Row 0 is already at the top. Otherwise the rule on sheet row RuleIndex+2 swaps with
-            ' the one above it, e.g. RuleIndex 3 swaps sheet rows 5 and 4.
-            If Not RuleIndex = 0 Then
+            ' Row 0 is already at the top, and the Other rule (row 1 of the block) does not move.
+            ' Otherwise the rule on sheet row RuleIndex+2 swaps with the one above it, e.g.
+            ' RuleIndex 3 swaps sheet rows 5 and 4.
+            If Not (RuleIndex = 0 OrElse RulesGrid_Dgv(1, RuleIndex).Value = "Other") Then
                 For ColumnIndex = Globals.Ribbons.Ribbon1.CategorySheetIndex To Globals.Ribbons.Ribbon1.CategorySheetIndex + 10  'Loop through the columns
                     ' The row above is saved first because the next loop overwrites it.
                     TempRuleList.Add(IndexCounter, Globals.Ribbons.Ribbon1.SettingsSheet.Cells(RuleIndex + 2 - 1, ColumnIndex).Value)
@@ -233,9 +235,9 @@ Partial Public Class RulesManager_Frm
 
         If Globals.Ribbons.Ribbon1.SettingsSheet Is Nothing Then
         Else
-            ' The last grid row cannot move down. Otherwise rows RuleIndex+2 and RuleIndex+3 swap
-            ' the same way as in RuleUp.
-            If Not RuleIndex >= RulesGrid_Dgv.Rows.Count - 1 Then
+            ' The last stored rule cannot move down, neither into nor past the Other rule, which is
+            ' listed last. Otherwise rows RuleIndex+2 and RuleIndex+3 swap the same way as in RuleUp.
+            If Not (RuleIndex >= RulesGrid_Dgv.Rows.Count - 1 OrElse RulesGrid_Dgv(1, RuleIndex + 1).Value = "Other") Then
                 For ColumnIndex = Globals.Ribbons.Ribbon1.CategorySheetIndex To Globals.Ribbons.Ribbon1.CategorySheetIndex + 10  'Loop through the columns
                     TempRuleList.Add(IndexCounter, Globals.Ribbons.Ribbon1.SettingsSheet.Cells(RuleIndex + 2 + 1, ColumnIndex).Value)
                     IndexCounter = IndexCounter + 1

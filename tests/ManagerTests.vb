@@ -82,26 +82,62 @@ Public Class ManagerTests
                      states.Add(String.Join(",", s.Column("D", 4)))
                      f.Close()
                  End Sub)
+        ' Reopened, the list has nothing ticked, so no rule button acts.
+        s.Manage(Sub(f)
+                     states.Add(Enabled(f))
+                     f.Close()
+                 End Sub)
         Assert.Equal({"EditRule_Btn,DeleteRule_Btn,RuleUp_Btn,RuleDown_Btn", "DeleteRule_Btn",
-                      "Group,Second,,First", "Group,First,,First"}, states)
+                      "Group,Second,,First", "Group,First,,First", ""}, states)
         Assert.Equal({"First", "Second"}, {s.Settings.Range("B2").Value, s.Settings.Range("B3").Value})
     End Sub
 
-    <Fact>
-    Public Sub Delete_Rule_removes_the_ticked_rules_and_moves_the_rest_up()
+    ''' <summary>The rules A, B and C in rows 2 to 4 and the Other rule Rest, listed in grid rows 0 to 3.</summary>
+    Private Shared Function ThreeRulesAndOther() As Session
         Dim s As New Session(Data)
         s.AddCategoryColumn("A1:C4", "Group")
         s.Rule(2, "RT1", "A", "", "Kind", "equal", "x")
         s.Rule(3, "RT1", "B", "", "Kind", "equal", "y")
         s.Rule(4, "RT1", "C", "", "Name", "equal", "c")
         s.OtherRule("Rest")
+        Return s
+    End Function
+
+    ''' <summary>The stored rule names of rows 2 to 5, then the Other rule's.</summary>
+    Private Shared Function Stored(s As Session) As String
+        Return String.Join(",", Enumerable.Range(2, 4).Select(Function(r) s.Settings.Cells(r, 2).Text)) & "|" & s.Settings.Range("F1").Text
+    End Function
+
+    ''' <summary>The manager with the rules of grid rows ticked and a button clicked.</summary>
+    Private Shared Sub TickAndClick(s As Session, button As String, ParamArray rows As Integer())
         s.Manage(Sub(f)
-                     Tick(f, True, 0, 3)
-                     Dialogs.Click(f, "DeleteRule_Btn")
+                     Tick(f, True, rows)
+                     Dialogs.Click(f, button)
                      f.Close()
                  End Sub)
-        Assert.Equal({"B", "C", Nothing}, {s.Settings.Range("B2").Value, s.Settings.Range("B3").Value, s.Settings.Range("B4").Value})
-        Assert.Null(s.Settings.Range("E1").Value)
+    End Sub
+
+    <Fact>
+    Public Sub Up_and_Down_next_to_the_Other_rule_move_nothing()
+        For Each button In {"RuleDown_Btn", "RuleUp_Btn"}
+            Dim s = ThreeRulesAndOther()
+            ' Down on C, the rule just above Rest; Up on Rest itself.
+            TickAndClick(s, button, If(button = "RuleDown_Btn", 2, 3))
+            Assert.Equal("A,B,C,|Rest", Stored(s))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Delete_Rule_removes_the_ticked_rules_and_keeps_the_others_in_order()
+        Dim cases = {
+            New With {.Rows = {0, 3}, .Stored = "B,C,,|"},
+            New With {.Rows = {2}, .Stored = "A,B,,|Rest"},
+            New With {.Rows = {3}, .Stored = "A,B,C,|"}}
+        For Each c In cases
+            Dim s = ThreeRulesAndOther()
+            TickAndClick(s, "DeleteRule_Btn", c.Rows)
+            Assert.Equal(c.Stored, Stored(s))
+        Next
     End Sub
 
     <Fact>

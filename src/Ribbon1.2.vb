@@ -112,6 +112,7 @@ Partial Public Class Ribbon1
         Globals.Ribbons.Ribbon1.ActvSheet = Globals.ThisAddIn.Application.ActiveSheet
         Globals.Ribbons.Ribbon1.ActiveSheetIndex = Globals.Ribbons.Ribbon1.ActvSheet.Index
         SheetCodeName = Globals.Ribbons.Ribbon1.ActvWorkbook.Worksheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).CodeName
+        SheetCodeNameInSettings = ""
         For Each itm In Globals.Ribbons.Ribbon1.ActvWorkbook.Worksheets
             If itm.Name = "Category settings-do not delete" Then
                 Globals.Ribbons.Ribbon1.SettingsSheetExists = True

@@ -43,7 +43,7 @@ Partial Public Class RulesManager_Frm
     ''' that matches a row gives its name to the category column, the Other rule's name goes where none
     ''' matches. Each listed rule's Status is the number of rows it categorised, or "Invalid" when a
     ''' column it names is no longer in the data range. A run that changes the column first keeps the
-    ''' column's earlier values for Undo.
+    ''' column's earlier values for Undo, and the sheet they came from.
     ''' </summary>
     Public Sub RulesValidation()
         On Error Resume Next
@@ -109,9 +109,17 @@ Partial Public Class RulesManager_Frm
         For DataRow = 1 To TotalRows
             If CellText(Globals.Ribbons.Ribbon1.ColumnRange.Cells(DataRow + 1, 1).Value) <> If(Results(DataRow), OtherName) Then Changed = True
         Next DataRow
-        If Not Changed Then Exit Sub
+        If Not Changed Then
+            ' A backup kept from another sheet's run is nothing of this sheet's to undo.
+            If Globals.Ribbons.Ribbon1.LastSheetCodeName <> Globals.Ribbons.Ribbon1.SheetCodeName Then
+                Globals.Ribbons.Ribbon1.Undo_Btn.Enabled = False
+                Globals.Ribbons.Ribbon1.Redo_Btn.Enabled = False
+            End If
+            Exit Sub
+        End If
 
         ' Undo reads the backup by key row - 2, from row 2 of the category column.
+        Globals.Ribbons.Ribbon1.LastSheetCodeName = Globals.Ribbons.Ribbon1.SheetCodeName
         Globals.Ribbons.Ribbon1.CatColBackup.Clear()
         For Curr = 2 To Globals.Ribbons.Ribbon1.ColumnRange.Rows.Count
             Globals.Ribbons.Ribbon1.CatColBackup.Add(CStr(Curr - 2), CellText(Globals.Ribbons.Ribbon1.ColumnRange.Cells(Curr, 1).Value))

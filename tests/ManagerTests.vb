@@ -165,6 +165,23 @@ Public Class ManagerTests
     End Sub
 
     <Fact>
+    Public Sub A_second_sheet_with_no_block_has_no_data_range_and_New_Category_says_so()
+        Dim s As New Session(Data)
+        Dim first = s.Sheet
+        Dim second = s.App.ActiveWorkbook.Worksheets.Add(After:=first)
+        first.Activate()
+        s.AddCategoryColumn("A1:C4", "Group")
+        Session.Fill(second, Data)
+        second.Activate()
+        Assert.Null(s.Ribbon.DataRange)
+        ' The manager, with no data range, asks for one at once.
+        Using d As New Dialogs(Dialogs.Press("OK"), Dialogs.Address("A1:C4"), Dialogs.OnForm(Of CATEGORY.RulesManager_Frm)(Sub(f) f.Close()))
+            s.Click("NewCategory_Btn")
+            Assert.Equal({"Please select Data Range first"}, d.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Reapply_after_a_data_change_rewrites_the_column_and_disables_itself()
         Dim s As New Session(Data)
         s.AddCategoryColumn("A1:C4", "Group")

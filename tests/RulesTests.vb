@@ -66,6 +66,33 @@ Public Class RulesTests
     End Sub
 
     <Fact>
+    Public Sub Undo_stays_with_the_sheet_whose_run_it_can_give_back()
+        Dim s = Categorised()
+        Dim first = s.Sheet
+        s.Rule(2, "RT1", "Fruit A", "", "Name", "equal", "apple")
+        s.Manage(Sub(f) f.Close())
+        ' Listed again on the same sheet, the rules change nothing and Undo still gives the run back.
+        s.Manage(Sub(f) f.Close())
+        Assert.True(s.Button("Undo_Btn").Enabled)
+
+        Dim second = s.App.ActiveWorkbook.Worksheets.Add(After:=first)
+        second.Activate()
+        Session.Fill(second, {New Object() {"Item"}, New Object() {"p"}, New Object() {"q"}})
+        s.AddCategoryColumn("A1:A3", "Type")
+        ' The second sheet's block starts at column 12; its Other rule names every row.
+        s.Settings.Cells(1, 12 + 4).Value = "RT6"
+        s.Settings.Cells(1, 12 + 5).Value = "All"
+        s.Manage(Sub(f) f.Close())
+        Assert.Equal("Type,All,All", String.Join(",", s.Column("B", 3)))
+
+        first.Activate()
+        s.Manage(Sub(f) f.Close())
+        Assert.False(s.Button("Undo_Btn").Enabled)
+        s.Click("Undo_Btn")
+        Assert.Equal("Group,Fruit A,,,", String.Join(",", s.Column("F", 5)))
+    End Sub
+
+    <Fact>
     Public Sub Cell_value_rules_match_listed_values_and_blank()
         AssertMatches(Categorised(), Cases(
             New Object() {"RT1", "Hit", "", "Name", "equal", "APPLE,blank"}, "1,3",

@@ -141,7 +141,7 @@ Partial Public Class NewRule_Frm
                 MsgBox("Please select the condition related to this rule!", 0, "CATEGORY")
                 Exit Sub
             End If
-            If RT2ColorSelection_Lvw.SelectedItems Is Nothing Then
+            If RT2ColorSelection_Lvw.CheckedItems.Count = 0 Then
                 MsgBox("Please select the colors from the color dropdown box!", 0, "CATEGORY")
                 Exit Sub
             Else

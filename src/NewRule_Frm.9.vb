@@ -122,12 +122,13 @@ Partial Public Class NewRule_Frm
     End Sub
 
     ''' <summary>
-    ''' The stored text at an offset from CategorySheetIndex in the edited rule's row.
+    ''' The stored text at an offset from CategorySheetIndex in the edited rule's row; "" for an
+    ''' empty cell, so that an empty list splits into no value.
     ''' </summary>
     Private Function RuleCell(ByVal Offset As Integer) As String
         On Error Resume Next
         RuleCell = ""
-        RuleCell = CStr(Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + Offset).Value)
+        RuleCell = If(CStr(Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + Offset).Value), "")
     End Function
 
     ''' <summary>

@@ -109,19 +109,32 @@ Public Class NewRuleTests
     End Sub
 
     <Fact>
-    Public Sub A_rule_without_a_name_is_not_saved()
-        Dim s = Categorised()
-        Using d As New Dialogs(Dialogs.OnForm(Of NewRule_Frm)(Sub(f)
-                                                                  Control(Of ListView)(f, "RulesList_Lvw").Items(2).Selected = True
-                                                                  Dialogs.Click(f, "Save_Btn")
-                                                                  Dialogs.Click(f, "Cancel_Btn")
-                                                              End Sub),
-                               Dialogs.Press("OK"),
-                               Dialogs.OnForm(Of RulesManager_Frm)(Sub(f) f.Close()))
-            s.Click("NewCategory_Btn")
-            Assert.Equal({"Please enter the name of the rule as how you want it to appear in the Catgeory column"}, d.Messages)
-        End Using
-        Assert.Null(s.Settings.Range("A2").Value)
+    Public Sub A_rule_failing_its_input_checks_is_not_saved()
+        Dim cases = {
+            New With {.Fill = CType(Sub(f As Form) Control(Of ListView)(f, "RulesList_Lvw").Items(2).Selected = True, Action(Of Form)),
+                      .Message = "Please enter the name of the rule as how you want it to appear in the Catgeory column"},
+            New With {.Fill = CType(Sub(f As Form)
+                                        Control(Of ListView)(f, "RulesList_Lvw").Items(1).Selected = True
+                                        Control(Of TextBox)(f, "RT2Name_Txt").Text = "NoColour"
+                                        Pick(f, "RT2Column_Cbx", "Name")
+                                        Pick(f, "RT2ColorType_Cbx", "Cell")
+                                        Pick(f, "RT2Condition_Cbx", "equal")
+                                    End Sub, Action(Of Form)),
+                      .Message = "Please select the colors from the color dropdown box!"}}
+        For Each c In cases
+            Dim s = Categorised()
+            Using d As New Dialogs(Dialogs.OnForm(Of NewRule_Frm)(Sub(f)
+                                                                      c.Fill.Invoke(f)
+                                                                      Dialogs.Click(f, "Save_Btn")
+                                                                      Dialogs.Click(f, "Cancel_Btn")
+                                                                  End Sub),
+                                   Dialogs.Press("OK"),
+                                   Dialogs.OnForm(Of RulesManager_Frm)(Sub(f) f.Close()))
+                s.Click("NewCategory_Btn")
+                Assert.Equal({c.Message}, d.Messages)
+            End Using
+            Assert.Null(s.Settings.Range("A2").Value)
+        Next
     End Sub
 
     <Fact>
@@ -188,6 +201,28 @@ Public Class NewRuleTests
             s.Click("ManageRules_Btn")
         End Using
         Assert.Equal("Renamed", s.Settings.Range("F1").Value)
+    End Sub
+
+    <Fact>
+    Public Sub Edit_Rule_on_a_colour_rule_with_an_empty_colour_list_ticks_no_colour()
+        Dim s = Categorised()
+        s.Sheet.Range("A3").Interior.Color = 255
+        s.Rule(2, "RT2", "NoColour", "", "Name", "Cell", "equal", Nothing)
+        Dim ticked As String = Nothing
+        Using d As New Dialogs(Dialogs.OnForm(Of RulesManager_Frm)(Sub(f)
+                                                                      ManagerTests.Tick(f, True, 0)
+                                                                      Dialogs.Click(f, "EditRule_Btn")
+                                                                  End Sub),
+                               Dialogs.OnForm(Of NewRule_Frm)(Sub(f)
+                                                                  Dim colours = Control(Of ListView)(f, "RT2ColorSelection_Lvw")
+                                                                  ticked = colours.CheckedItems.Count & " of " & colours.Items.Count
+                                                                  Dialogs.Click(f, "Cancel_Btn")
+                                                              End Sub),
+                               Dialogs.OnForm(Of RulesManager_Frm)(Sub(f) f.Close()))
+            s.Click("ManageRules_Btn")
+            Assert.Equal(0, d.Pending)
+        End Using
+        Assert.Equal("0 of 2", ticked)
     End Sub
 
 End Class

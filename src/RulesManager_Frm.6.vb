@@ -109,14 +109,7 @@ Partial Public Class RulesManager_Frm
         For DataRow = 1 To TotalRows
             If CellText(Globals.Ribbons.Ribbon1.ColumnRange.Cells(DataRow + 1, 1).Value) <> If(Results(DataRow), OtherName) Then Changed = True
         Next DataRow
-        If Not Changed Then
-            ' A backup kept from another sheet's run is nothing of this sheet's to undo.
-            If Globals.Ribbons.Ribbon1.LastSheetCodeName <> Globals.Ribbons.Ribbon1.SheetCodeName Then
-                Globals.Ribbons.Ribbon1.Undo_Btn.Enabled = False
-                Globals.Ribbons.Ribbon1.Redo_Btn.Enabled = False
-            End If
-            Exit Sub
-        End If
+        If Not Changed Then Exit Sub
 
         ' Undo reads the backup by key row - 2, from row 2 of the category column.
         Globals.Ribbons.Ribbon1.LastSheetCodeName = Globals.Ribbons.Ribbon1.SheetCodeName

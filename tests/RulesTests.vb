@@ -90,6 +90,21 @@ Public Class RulesTests
         Assert.False(s.Button("Undo_Btn").Enabled)
         s.Click("Undo_Btn")
         Assert.Equal("Group,Fruit A,,,", String.Join(",", s.Column("F", 5)))
+
+        ' A run on the second sheet again, then Data Range on the first, cancelled: no rules run there.
+        second.Activate()
+        s.Settings.Cells(1, 12 + 5).Value = "Rest"
+        s.Manage(Sub(f) f.Close())
+        Assert.True(s.Button("Undo_Btn").Enabled)
+        first.Activate()
+        Using d As New Dialogs(New Dialogs.Answer With {
+            .Takes = Function(f) f.GetType().Name = "InputBoxForm",
+            .Act = Sub(f) DirectCast(f.Controls("Cancel"), Button).PerformClick()})
+            s.Click("DataRange_Btn")
+        End Using
+        Assert.False(s.Button("Undo_Btn").Enabled)
+        s.Click("Undo_Btn")
+        Assert.Equal("Group,Fruit A,,,", String.Join(",", s.Column("F", 5)))
     End Sub
 
     <Fact>

@@ -20,7 +20,7 @@ Partial Public Class Ribbon1
         Globals.Ribbons.Ribbon1.ActiveSheetIndex = Globals.Ribbons.Ribbon1.ActvSheet.Index
         EnsureCodeName(Globals.Ribbons.Ribbon1.ActvWorkbook)
         ' The code name is the key because it stays the same when the user renames the tab.
-        SheetCodeName = Globals.Ribbons.Ribbon1.ActvWorkbook.Worksheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).CodeName
+        SheetCodeName = Globals.Ribbons.Ribbon1.ActvWorkbook.Sheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).CodeName
         ' A backup kept from another sheet's run is nothing of this sheet's to undo.
         If Globals.Ribbons.Ribbon1.LastSheetCodeName <> SheetCodeName Then
             Globals.Ribbons.Ribbon1.Undo_Btn.Enabled = False
@@ -28,13 +28,7 @@ Partial Public Class Ribbon1
         End If
         SettingsSheetExists = False
         SheetCodeNameInSettings = ""
-        If ColumnRangeDeleted(Globals.Ribbons.Ribbon1.ColumnRange) Then
-            If Globals.Ribbons.Ribbon1.SettingsSheetExists AndAlso Not SheetCodeNameInSettings = "" Then
-                Globals.Ribbons.Ribbon1.ColumnRange = Nothing
-                Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 2).Value = ""
-                Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 3).Value = ""
-            End If
-        End If
+        Globals.Ribbons.Ribbon1.SettingsSheet = Nothing
         For Each itm In Globals.Ribbons.Ribbon1.ActvWorkbook.Worksheets
             ' The settings sheet is found only by this exact tab name. If the tab is renamed, it
             ' is no longer found.
@@ -57,28 +51,37 @@ Partial Public Class Ribbon1
                     Exit For
                 End If
             Next
+            ' A category column the user has deleted is dropped from memory and from this block.
+            If ColumnRangeDeleted(Globals.Ribbons.Ribbon1.ColumnRange) Then
+                If Globals.Ribbons.Ribbon1.SettingsSheetExists AndAlso Not SheetCodeNameInSettings = "" Then
+                    Globals.Ribbons.Ribbon1.ColumnRange = Nothing
+                    Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 2).Value = ""
+                    Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 3).Value = ""
+                End If
+            End If
 200:
             If Not SheetCodeNameInSettings = "" Then
                 If SheetCodeName = SheetCodeNameInSettings Then
 
-                    ' A data range held in memory for this sheet wins and is saved. Otherwise the
-                    ' saved address is reloaded.
-                    If Not Globals.Ribbons.Ribbon1.DataRange Is Nothing AndAlso Globals.Ribbons.Ribbon1.DataRange.Parent.Codename = SheetCodeName Then
+                    ' A data range held in memory for this sheet (of this workbook) wins and is saved.
+                    ' Otherwise the saved address is reloaded.
+                    If Not Globals.Ribbons.Ribbon1.DataRange Is Nothing AndAlso Globals.Ribbons.Ribbon1.DataRange.Parent.Codename = SheetCodeName AndAlso Globals.Ribbons.Ribbon1.DataRange.Parent.Parent.Name = Globals.Ribbons.Ribbon1.ActvWorkbook.Name Then
                         Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 1).Value = Globals.Ribbons.Ribbon1.DataRange.Address
                     Else
                         If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 1).Value <> "" Then
                             ' The saved address has no sheet part, so it is prefixed with the
-                            ' quoted active sheet name. The quotes keep names with spaces valid.
-                            Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.Range("'" & Globals.Ribbons.Ribbon1.ActvSheet.Name & "'!" & Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 1).Value)
+                            ' quoted active sheet name. The quotes keep names with spaces valid, and
+                            ' an apostrophe in the name is doubled inside them.
+                            Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.Range("'" & Replace(Globals.Ribbons.Ribbon1.ActvSheet.Name, "'", "''") & "'!" & Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 1).Value)
                         End If
                     End If
 
-                    If Not Globals.Ribbons.Ribbon1.ColumnRange Is Nothing AndAlso Globals.Ribbons.Ribbon1.ColumnRange.Parent.Codename = SheetCodeName Then
+                    If Not Globals.Ribbons.Ribbon1.ColumnRange Is Nothing AndAlso Globals.Ribbons.Ribbon1.ColumnRange.Parent.Codename = SheetCodeName AndAlso Globals.Ribbons.Ribbon1.ColumnRange.Parent.Parent.Name = Globals.Ribbons.Ribbon1.ActvWorkbook.Name Then
                         Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 3).Value = Globals.Ribbons.Ribbon1.ColumnRange.Address
                         Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 2).Value = Globals.Ribbons.Ribbon1.ColumnRange.Cells(1, 1).Text
                     Else
                         If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 3).Value <> "" Then
-                            Globals.Ribbons.Ribbon1.ColumnRange = Globals.ThisAddIn.Application.Range("'" & Globals.Ribbons.Ribbon1.ActvSheet.Name & "'!" & Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 3).Value)
+                            Globals.Ribbons.Ribbon1.ColumnRange = Globals.ThisAddIn.Application.Range("'" & Replace(Globals.Ribbons.Ribbon1.ActvSheet.Name, "'", "''") & "'!" & Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 3).Value)
                         Else
                             ' A category column left over from another sheet is not this sheet's.
                             Globals.Ribbons.Ribbon1.ColumnRange = Nothing
@@ -89,8 +92,9 @@ Partial Public Class Ribbon1
             Else
 
                 ' This sheet has no block yet, so it takes the first block whose code-name cell is
-                ' blank. Nothing is written until a data range is chosen, and a category column left
-                ' over from another sheet is dropped.
+                ' blank. Nothing is written until a data range is chosen, and a data range or a
+                ' category column left over from another sheet is dropped.
+                Globals.Ribbons.Ribbon1.DataRange = Nothing
                 Globals.Ribbons.Ribbon1.ColumnRange = Nothing
                 For i = 1 To 1000 Step 11
                     If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, i).Value = "" Then
@@ -116,8 +120,9 @@ Partial Public Class Ribbon1
         Globals.Ribbons.Ribbon1.ActvWorkbook = Globals.ThisAddIn.Application.ActiveWorkbook
         Globals.Ribbons.Ribbon1.ActvSheet = Globals.ThisAddIn.Application.ActiveSheet
         Globals.Ribbons.Ribbon1.ActiveSheetIndex = Globals.Ribbons.Ribbon1.ActvSheet.Index
-        SheetCodeName = Globals.Ribbons.Ribbon1.ActvWorkbook.Worksheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).CodeName
+        SheetCodeName = Globals.Ribbons.Ribbon1.ActvWorkbook.Sheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).CodeName
         SheetCodeNameInSettings = ""
+        Globals.Ribbons.Ribbon1.SettingsSheet = Nothing
         For Each itm In Globals.Ribbons.Ribbon1.ActvWorkbook.Worksheets
             If itm.Name = "Category settings-do not delete" Then
                 Globals.Ribbons.Ribbon1.SettingsSheetExists = True
@@ -166,7 +171,7 @@ Partial Public Class Ribbon1
         Globals.Ribbons.Ribbon1.PrepareForForms()
         Dim oldDataRange As Excel.Range
         If Globals.Ribbons.Ribbon1.SettingsSheetExists Then
-            For i = 1 To 1000 Step 1
+            For i = 1 To 1000 Step 11
                 If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, i).Value = SheetCodeName Then
                     Globals.Ribbons.Ribbon1.CategorySheetIndex = i
                     Exit For
@@ -214,6 +219,7 @@ Partial Public Class Ribbon1
 
             If CStr(Globals.Ribbons.Ribbon1.DataRange.Cells(1, i).Value) = "" Then
                 MsgBox("Data Range should be organized and have labeled columns. Please check the data and try again!", Buttons:=vbOKOnly, Title:="CATEGORY")
+                Globals.Ribbons.Ribbon1.DataRange = Nothing
                 Exit Sub
             End If
         Next
@@ -226,7 +232,7 @@ Partial Public Class Ribbon1
             Globals.Ribbons.Ribbon1.SettingsSheet.Visible = XlSheetVisibility.xlSheetHidden
             Globals.Ribbons.Ribbon1.ActiveSheetIndex = Globals.Ribbons.Ribbon1.ActvSheet.Index
             ' Adding a sheet makes it active, so the user's sheet is activated again.
-            Globals.Ribbons.Ribbon1.ActvWorkbook.Worksheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).Activate()
+            Globals.Ribbons.Ribbon1.ActvWorkbook.Sheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).Activate()
             ' DataRange is restored from the copy taken after the input box.
             Globals.Ribbons.Ribbon1.DataRange = oldDataRange
         End If

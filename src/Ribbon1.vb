@@ -243,8 +243,10 @@ Partial Public Class Ribbon1
         Globals.Ribbons.Ribbon1.ActiveSheetIndex = Globals.Ribbons.Ribbon1.ActvSheet.Index
 
         ' The sheet's code name is the key, so renaming the sheet tab keeps its settings.
-        SheetCodeName = Globals.Ribbons.Ribbon1.ActvWorkbook.Worksheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).CodeName
+        SheetCodeName = Globals.Ribbons.Ribbon1.ActvWorkbook.Sheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).CodeName
 
+        ' A settings sheet of another workbook is not this one's.
+        Globals.Ribbons.Ribbon1.SettingsSheet = Nothing
         For Each sht In Globals.Ribbons.Ribbon1.ActvWorkbook.Worksheets
             ' The match is exact. A renamed settings sheet is not found.
             If sht.Name = "Category settings-do not delete" Then
@@ -256,10 +258,10 @@ Partial Public Class Ribbon1
 
 100:
 
-        ' Every column of row 1 is searched for the code name. On a match, that column becomes
-        ' CategorySheetIndex and the jump skips the free-block search below.
+        ' The first column of each block in row 1 is searched for the code name. On a match, that
+        ' column becomes CategorySheetIndex and the jump skips the free-block search below.
         If (Globals.Ribbons.Ribbon1.SettingsSheet Is Nothing) <> True Then
-            For i As Integer = 1 To 1000
+            For i As Integer = 1 To 1000 Step 11
 
                 If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, i).Value = SheetCodeName Then
 

@@ -146,6 +146,7 @@ Partial Public Class RulesManager_Frm
     Private Sub DataRange_Btn_Click(sender As Object, e As EventArgs) Handles DataRange_Btn.Click
         ' A cancelled or failed selection jumps to EndM, so the form is always shown again.
         On Error GoTo EndM
+        Dim OldDataRange As Excel.Range = Globals.Ribbons.Ribbon1.DataRange
 
         If Not Globals.Ribbons.Ribbon1.DataRange Is Nothing Then
             Me.BeginInvoke(New MethodInvoker(AddressOf delayedHide))
@@ -160,10 +161,12 @@ Partial Public Class RulesManager_Frm
 
         If Globals.Ribbons.Ribbon1.DataRange Is Nothing Then GoTo EndM
 
-        ' The first row of the chosen range must hold a label for every column.
+        ' The first row of the chosen range must hold a label for every column; a refused range gives
+        ' way to the one chosen before.
         For x = 1 To Globals.Ribbons.Ribbon1.DataRange.Columns.Count
             If CStr(Globals.Ribbons.Ribbon1.DataRange.Cells(1, x).Value) = "" Then
                 MsgBox("Data Range should be organized And have labeled columns. Please check the data And try again!", vbOKOnly, "CATEGORY")
+                Globals.Ribbons.Ribbon1.DataRange = OldDataRange
                 GoTo EndM
             End If
         Next x
@@ -206,12 +209,10 @@ EndM:
     Public Sub DataRangeAdj()
         On Error Resume Next
 
+        ' With the column placed first, the range moves one column right (Col_Letter counts from its
+        ' first column).
         If CategoryInsertOptions_Cbx.SelectedIndex = 0 Then
-            Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.Range(Col_Letter(Globals.Ribbons.Ribbon1.DataRange.Column + 1) & Globals.Ribbons.Ribbon1.DataRange.Row & " : " & Col_Letter(Globals.Ribbons.Ribbon1.DataRange.Columns.Count + 1) & Globals.Ribbons.Ribbon1.DataRange.Rows.Count + Globals.Ribbons.Ribbon1.DataRange.Row - 1)
-        End If
-
-        If CategoryInsertOptions_Cbx.SelectedIndex = 0 Then
-            Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.Range(Col_Letter(Globals.Ribbons.Ribbon1.DataRange.Column + 1) & Globals.Ribbons.Ribbon1.DataRange.Row & " : " & Col_Letter(Globals.Ribbons.Ribbon1.DataRange.Columns.Count + 1) & Globals.Ribbons.Ribbon1.DataRange.Rows.Count + Globals.Ribbons.Ribbon1.DataRange.Row - 1)
+            Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.Range(Col_Letter(2) & Globals.Ribbons.Ribbon1.DataRange.Row & " : " & Col_Letter(Globals.Ribbons.Ribbon1.DataRange.Columns.Count + 1) & Globals.Ribbons.Ribbon1.DataRange.Rows.Count + Globals.Ribbons.Ribbon1.DataRange.Row - 1)
         End If
 
     End Sub

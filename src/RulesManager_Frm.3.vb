@@ -50,14 +50,14 @@ Partial Public Class RulesManager_Frm
         Globals.Ribbons.Ribbon1.ColumnRange = Globals.ThisAddIn.Application.Range(Col_Letter(CategoryCol) & Globals.Ribbons.Ribbon1.DataRange.Row & " : " & Col_Letter(CategoryCol) & Globals.Ribbons.Ribbon1.DataRange.Rows.Count + Globals.Ribbons.Ribbon1.DataRange.Row - 1)
         If CategoryInsertOptions_Cbx.SelectedIndex = 0 Then
             ' With the column placed first, DataRange starts one column to the right and ends at
-            ' column Columns.Count + 1.
-            Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.Range(Col_Letter(Globals.Ribbons.Ribbon1.DataRange.Column + 1) & Globals.Ribbons.Ribbon1.DataRange.Row & " : " & Col_Letter(Globals.Ribbons.Ribbon1.DataRange.Columns.Count + 1) & Globals.Ribbons.Ribbon1.DataRange.Rows.Count + Globals.Ribbons.Ribbon1.DataRange.Row - 1)
+            ' column Columns.Count + 1, both counted from its first column as Col_Letter counts.
+            Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.Range(Col_Letter(2) & Globals.Ribbons.Ribbon1.DataRange.Row & " : " & Col_Letter(Globals.Ribbons.Ribbon1.DataRange.Columns.Count + 1) & Globals.Ribbons.Ribbon1.DataRange.Rows.Count + Globals.Ribbons.Ribbon1.DataRange.Row - 1)
         Else
             If CategoryInsertOptions_Cbx.SelectedIndex > 1 Then
                 ' DataRange is widened by one column only for before or after, and only when the
                 ' new column does not fall just past the last data column.
                 If CategoryCol <> Globals.Ribbons.Ribbon1.DataRange.Columns.Count + 1 Then
-                    Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.Range(Col_Letter(Globals.Ribbons.Ribbon1.DataRange.Column) & Globals.Ribbons.Ribbon1.DataRange.Row & " : " & Col_Letter(Globals.Ribbons.Ribbon1.DataRange.Columns.Count + 1) & Globals.Ribbons.Ribbon1.DataRange.Rows.Count + Globals.Ribbons.Ribbon1.DataRange.Row - 1)
+                    Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.Range(Col_Letter(1) & Globals.Ribbons.Ribbon1.DataRange.Row & " : " & Col_Letter(Globals.Ribbons.Ribbon1.DataRange.Columns.Count + 1) & Globals.Ribbons.Ribbon1.DataRange.Rows.Count + Globals.Ribbons.Ribbon1.DataRange.Row - 1)
                 End If
             End If
         End If
@@ -119,7 +119,7 @@ Partial Public Class RulesManager_Frm
             Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 3).Value = Globals.Ribbons.Ribbon1.ColumnRange.Address
             ' The code name is stored rather than the sheet name because renaming a sheet in Excel
             ' does not change its code name.
-            Globals.Ribbons.Ribbon1.SheetCodeName = Globals.Ribbons.Ribbon1.ActvWorkbook.Worksheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).CodeName
+            Globals.Ribbons.Ribbon1.SheetCodeName = Globals.Ribbons.Ribbon1.ActvWorkbook.Sheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).CodeName
             Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex).Value = Globals.Ribbons.Ribbon1.SheetCodeName
             Globals.Ribbons.Ribbon1.ColumnRange.Cells(1, 1).value = CategoryName_Txt.Text
         End If
@@ -142,7 +142,7 @@ Partial Public Class RulesManager_Frm
             Globals.Ribbons.Ribbon1.SettingsSheet.Visible = Excel.XlSheetVisibility.xlSheetHidden
             If DR IsNot Nothing Then Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 1).Value = DR.Address
             ' Adding a worksheet makes it the active sheet, so the data sheet is activated again.
-            Globals.Ribbons.Ribbon1.ActvWorkbook.Worksheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).Activate()
+            Globals.Ribbons.Ribbon1.ActvWorkbook.Sheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).Activate()
             Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex).Value = Globals.Ribbons.Ribbon1.SheetCodeName
             Globals.Ribbons.Ribbon1.DataRange = DR
         End If

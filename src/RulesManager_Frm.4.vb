@@ -144,6 +144,7 @@ PopulateDataRange:
 
     Private Sub DataRange_Txt_Enter(sender As Object, e As EventArgs) Handles DataRange_Txt.Enter
         On Error GoTo PopulateDataRange
+        Dim OldDataRange As Excel.Range = Globals.Ribbons.Ribbon1.DataRange
         'Checks if DataRange is defined and retains the range if existing.
         If Globals.Ribbons.Ribbon1.DataRange IsNot Nothing Then
             ' BeginInvoke queues delayedHide on the form's message queue instead of running it
@@ -164,11 +165,12 @@ PopulateDataRange:
         Else
             Dim nCols As Integer = Globals.Ribbons.Ribbon1.DataRange.Columns.Count
             For colCyc = 1 To nCols
-                ' Every column needs a header in the first row. When this check fails, the new
-                ' selection is already stored in DataRange, but the textbox and Delete_Btn
-                ' keep their old state.
+                ' Every column needs a header in the first row. When this check fails, the range
+                ' chosen before is put back, so DataRange, the textbox and Delete_Btn keep their
+                ' old state.
                 If CStr(Globals.Ribbons.Ribbon1.DataRange.Cells(1, colCyc).Value) = "" Then
                     MsgBox("Data Range should be organized And have labeled columns. Please check the data And try again!", MsgBoxStyle.OkOnly, "CATEGORY")
+                    Globals.Ribbons.Ribbon1.DataRange = OldDataRange
                     GoTo PopulateDataRange
                 End If
             Next

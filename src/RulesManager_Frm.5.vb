@@ -59,6 +59,7 @@ Partial Public Class RulesManager_Frm
         RulesList_Frm.EditMode = True
         RulesList_Frm.RulesList_Lvw.Enabled = False
         RulesList_Frm.ShowDialog(ParentForm)
+        RulesList_Frm.Dispose()
 
     End Sub
 
@@ -92,6 +93,7 @@ Partial Public Class RulesManager_Frm
             BeginInvoke(New MethodInvoker(AddressOf delayedHide))
             If RulesList_Frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             End If
+            RulesList_Frm.Dispose()
         End If
     End Sub
 
@@ -161,21 +163,25 @@ Partial Public Class RulesManager_Frm
 
             Exit Sub
         Else
+            Dim OldDataRange As Microsoft.Office.Interop.Excel.Range = Globals.Ribbons.Ribbon1.DataRange
             hide()
             ' Type 8 makes Excel's InputBox return a Range chosen on the sheet. The form is hidden
-            ' first so the user can reach the workbook.
+            ' first so the user can reach the workbook, and shown again on every way out.
             Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.InputBox("Please select Data Range", "CATEGORY", Type:=8)
 
             If Globals.Ribbons.Ribbon1.DataRange Is Nothing Then
+                Visible = True
                 Exit Sub
             Else
                 For ColumnIndex = 1 To Globals.Ribbons.Ribbon1.DataRange.Columns.Count
                     ' Every column in the first row of the chosen range must have a header label,
-                    ' or the range is rejected.
+                    ' or the range is rejected and the one chosen before is kept.
                     If CStr(Globals.Ribbons.Ribbon1.DataRange.Cells(1, ColumnIndex).Value) = "" Then
                         MsgBox("Data Range should be organized and have labeled columns. Please check the data and try again!",
                                MsgBoxStyle.OkOnly,
                                Title:="CATEGORY")
+                        Globals.Ribbons.Ribbon1.DataRange = OldDataRange
+                        Visible = True
                         Exit Sub
                     End If
                 Next ColumnIndex
@@ -370,6 +376,7 @@ debug:
             BeginInvoke(New MethodInvoker(AddressOf delayedHide))
             If RulesList_Frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             End If
+            RulesList_Frm.Dispose()
         End If
     End Sub
 End Class

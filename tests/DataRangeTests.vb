@@ -34,6 +34,18 @@ Public Class DataRangeTests
             Assert.Equal({"Data Range should be organized and have labeled columns. Please check the data and try again!"}, d.Messages)
         End Using
         Assert.Equal(1, s.App.ActiveWorkbook.Worksheets.Count)
+
+        ' With A1:A2 saved, a refused range is not what the Rules Manager shows and saves next.
+        s.ChooseDataRange("A1:A2", Sub(f) f.Close())
+        Using d As New Dialogs(Dialogs.Address("A1:C2"), Dialogs.Press("OK"))
+            s.Click("DataRange_Btn")
+        End Using
+        Dim shown As String = Nothing
+        s.Manage(Sub(f)
+                     shown = Dialogs.Find(Of TextBox)(f, "DataRange_Txt").Text
+                     f.Close()
+                 End Sub)
+        Assert.Equal({"$A$1:$A$2", "$A$1:$A$2"}, {shown, s.Settings.Range("B1").Value})
     End Sub
 
 End Class

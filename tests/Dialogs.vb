@@ -80,6 +80,13 @@ Friend Class Dialogs
                    End Sub}
     End Function
 
+    ''' <summary>Presses Cancel in Excel's input box.</summary>
+    Public Shared Function CancelInput() As Answer
+        Return New Answer With {
+            .Takes = Function(f) f.GetType().Name = "InputBoxForm",
+            .Act = Sub(f) DirectCast(f.Controls("Cancel"), Button).PerformClick()}
+    End Function
+
     ''' <summary>Presses a message box's button (OK, Yes, No, Cancel).</summary>
     Public Shared Function Press(buttonText As String) As Answer
         Return New Answer With {

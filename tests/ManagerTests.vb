@@ -46,6 +46,43 @@ Public Class ManagerTests
             s.Click("ManageRules_Btn")
             Assert.Equal({"Data Range should be organized And have labeled columns. Please check the data And try again!"}, d.Messages)
         End Using
+
+        ' A range refused from the range button or the range box leaves the one chosen before to Apply.
+        For Each way In {"DataRange_Btn", "DataRange_Txt"}
+            Dim t As New Session(Data)
+            Using d As New Dialogs(Dialogs.Address("A1:C4"),
+                                   Dialogs.OnForm(Of CATEGORY.RulesManager_Frm)(Sub(f)
+                                                                                   If way = "DataRange_Btn" Then
+                                                                                       Dialogs.Click(f, way)
+                                                                                   Else
+                                                                                       Dialogs.Find(Of TextBox)(f, "CategoryName_Txt").Focus()
+                                                                                       Dialogs.Find(Of TextBox)(f, way).Focus()
+                                                                                   End If
+                                                                                   Dialogs.Click(f, "Apply_Btn")
+                                                                                   f.Close()
+                                                                               End Sub),
+                                   Dialogs.Address("A1:D4"), Dialogs.Press("OK"))
+                t.Click("DataRange_Btn")
+                Assert.Equal(0, d.Pending)
+            End Using
+            Assert.Equal({"Sheet1", "$B$1:$D$4", "CATEGORY", "$A$1:$A$4"}, t.Block())
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub A_deleted_category_column_is_dropped_and_can_be_inserted_again()
+        Dim s As New Session(Data)
+        s.AddCategoryColumn("A1:C4", "Group")
+        s.Sheet.Columns(4).Delete()
+        Dim insertOffered = False
+        s.Manage(Sub(f)
+                     insertOffered = Dialogs.Find(Of Panel)(f, "CategoryColInsert_Pnl").Visible
+                     Dialogs.Find(Of TextBox)(f, "CategoryName_Txt").Text = "Type"
+                     Dialogs.Click(f, "Apply_Btn")
+                     f.Close()
+                 End Sub)
+        Assert.True(insertOffered)
+        Assert.Equal({"Sheet1", "$B$1:$D$4", "Type", "$A$1:$A$4"}, s.Block())
     End Sub
 
     ''' <summary>Ticks or unticks rules' boxes in the grid as a user does, ending each edit.</summary>
@@ -179,6 +216,41 @@ Public Class ManagerTests
             s.Click("NewCategory_Btn")
             Assert.Equal({"Please select Data Range first"}, d.Messages)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub A_second_workbook_keeps_its_own_settings_and_ranges()
+        Dim s As New Session(Data)
+        Dim bookA = s.App.ActiveWorkbook
+        s.AddCategoryColumn("A1:C4", "Group")
+        Dim bookB = s.App.Workbooks.Add()
+        Dim otherB = bookB.Worksheets.Add(After:=s.Sheet)
+        bookB.Worksheets(1).Activate()
+        Session.Fill(s.Sheet, Data)
+        ' The Rules Manager asks at once for book B's range; Apply gives book B its own settings sheet.
+        Using d As New Dialogs(Dialogs.Address("A1:C4"),
+                               Dialogs.OnForm(Of CATEGORY.RulesManager_Frm)(Sub(f)
+                                                                               Dialogs.Find(Of TextBox)(f, "CategoryName_Txt").Text = "Type"
+                                                                               Dialogs.Click(f, "Apply_Btn")
+                                                                               f.Close()
+                                                                           End Sub))
+            s.Click("ManageRules_Btn")
+        End Using
+        Assert.Equal({"Sheet1", "$B$1:$D$4", "Type", "$A$1:$A$4"}, s.Block())
+
+        ' Back in book A, whose sheet has the same code name, its own block stays.
+        otherB.Activate()
+        bookA.Worksheets(1).Activate()
+        s.Manage(Sub(f) f.Close())
+        Assert.Equal({"Sheet1", "$A$1:$C$4", "Group", "$D$1:$D$4"}, s.Block())
+
+        ' Book B's second sheet has no block: Data Range there, cancelled, writes none.
+        otherB.Activate()
+        Using d As New Dialogs(Dialogs.CancelInput(), Dialogs.OnForm(Of CATEGORY.RulesManager_Frm)(Sub(f) f.Close()))
+            s.Click("DataRange_Btn")
+            Assert.Equal(1, d.Pending)
+        End Using
+        Assert.Null(s.Settings.Range("L1").Value)
     End Sub
 
     <Fact>

@@ -97,9 +97,7 @@ Public Class RulesTests
         s.Manage(Sub(f) f.Close())
         Assert.True(s.Button("Undo_Btn").Enabled)
         first.Activate()
-        Using d As New Dialogs(New Dialogs.Answer With {
-            .Takes = Function(f) f.GetType().Name = "InputBoxForm",
-            .Act = Sub(f) DirectCast(f.Controls("Cancel"), Button).PerformClick()})
+        Using d As New Dialogs(Dialogs.CancelInput())
             s.Click("DataRange_Btn")
         End Using
         Assert.False(s.Button("Undo_Btn").Enabled)

@@ -403,7 +403,7 @@ Nxt:
         End If
     End Sub
 
-    Function GetRGBFromLong(longColor As Long) As Integer
+    Function GetRGBFromLong(longColor As Long) As String
         Dim res As String
         Dim red As String
         Dim green As String
@@ -425,13 +425,13 @@ Nxt:
         Dim lngGreen As Long
         Dim lngBlue As Long
 
-        ' Low byte, middle byte, then high byte, written high first. 65280 (&HFF00) gives
-        ' "0,255,0" and 255 gives "0,0,255".
+        ' Low byte (red), middle byte (green), then high byte (blue), written as "R,G,B". 65280
+        ' (&HFF00) gives "0,255,0" and 255 gives "255,0,0".
         lngRed = (ColDec And &HFF&) \ 1
         lngGreen = (ColDec And &HFF00&) \ 256
         lngBlue = ColDec \ 65536
 
-        xlfDec2RGB = lngBlue & "," & lngGreen & "," & lngRed
+        xlfDec2RGB = lngRed & "," & lngGreen & "," & lngBlue
     End Function
 
 #Region "List Buttons and Boxes"
@@ -606,12 +606,12 @@ Nxt:
     Private Sub NewRule_Frm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         On Error Resume Next
         Dim TimeOutFrm As New RulesManager_Frm
-        ' With an owner, the hidden owner is shown again. Otherwise a new rules manager is opened
-        ' modally.
+        ' With an owner, the hidden owner is shown again, which reloads its list, and the new
+        ' manager is not needed. Otherwise a new rules manager is opened modally.
         If Me.Owner IsNot Nothing Then
             Me.Owner.Visible = True
             Me.Hide()
-            TimeOutFrm.PopulateGrid()
+            TimeOutFrm.Dispose()
             Me.Close()
         Else
             TimeOutFrm.PopulateGrid()

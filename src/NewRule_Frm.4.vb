@@ -18,8 +18,8 @@ Partial Public Class NewRule_Frm
     ''' </summary>
     Sub SaveRule()
 
-        ' With this in effect, a failing interop call does not stop the method. Execution moves on
-        ' to the next statement, and the cell that failed keeps its old value.
+        ' While the row is prepared a failing interop call does not stop the method: execution moves
+        ' on to the next statement. The Other rule, written to row 1, needs no free row.
         On Error Resume Next
         If Not Globals.Ribbons.Ribbon1.SettingsSheet Is Nothing Then
             ' Create a new row for the new rule
@@ -36,6 +36,9 @@ Partial Public Class NewRule_Frm
             NewRuleRowNum = 2
             Globals.Ribbons.Ribbon1.SettingsSheet.Rows(NewRuleRowNum).numberformat = "@"
         End If
+        ' From here a failed read or write stops the save with a message, and the input stays on
+        ' the form instead of being cleared as if saved.
+        On Error GoTo SaveFailed
 
         If RulesList_Lvw.Items.Item(0).Selected Then
             If RT1Name_Txt.Text = "" Then
@@ -51,7 +54,7 @@ Partial Public Class NewRule_Frm
                 MsgBox("Please select the condition related to this rule!", 0, "CATEGORY")
                 Exit Sub
             End If
-            If RT1Value1_Lbx.SelectedItem = Nothing Then
+            If RT1Value1_Lbx.CheckedItems.Count = 0 Then
                 MsgBox("Please select the values related to this rule!", 0, "CATEGORY")
                 Exit Sub
             End If
@@ -65,7 +68,7 @@ Partial Public Class NewRule_Frm
                         MsgBox("Please select column 2 condition related to this rule!", 0, "CATEGORY")
                         Exit Sub
                     End If
-                    If RT1Value2_Lbx.SelectedItem = Nothing Then
+                    If RT1Value2_Lbx.CheckedItems.Count = 0 Then
                         MsgBox("Please select column 2 values related to this rule!", 0, "CATEGORY")
                         Exit Sub
                     End If
@@ -415,11 +418,13 @@ Partial Public Class NewRule_Frm
                     ' NewRuleRowNum. A non-empty offset 4 in row 1 means one already exists.
                     If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 4).Value <> "" Then
                         ' Style 3 is Yes/No/Cancel. Both No and Cancel keep the existing Other
-                        ' rule, but the form is still cleared and may close.
+                        ' rule, and the entry stays on the form.
                         If MsgBox("An Other rule already exists! Would you like to replace it by this rule?", 3, "CATEGORY") = MsgBoxResult.Yes Then
                             Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 4).Value = "RT6"
                             Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 5).Value = RT6Name_Txt.Text
                             Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value = RT6Desc_Rtx.Text
+                        Else
+                            Exit Sub
                         End If
                     Else
                         Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 4).Value = "RT6"
@@ -435,7 +440,10 @@ Partial Public Class NewRule_Frm
         ' When KeepOpen is set, the form stays open with the saved kind's controls cleared, ready
         ' for the next rule.
         If KeepOpen = False Then Me.Close()
+        Exit Sub
 
+SaveFailed:
+        MsgBox("The rule could not be saved. Please check the data and try again!", 0, "CATEGORY")
     End Sub
 
 #End Region

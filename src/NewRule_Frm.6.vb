@@ -10,8 +10,8 @@ Partial Public Class NewRule_Frm
     ''' for correction.
     ''' </summary>
     Public Sub SaveEditRule()
-        ' From here on any failing statement is skipped and the next one runs, so the later
-        ' writes, the Clear call and the close still happen after an error partway through.
+        ' While the row is prepared any failing statement is skipped and the next one runs: the
+        ' Other rule (row 0 here) is written to row 1.
         On Error Resume Next
         If Globals.Ribbons.Ribbon1.SettingsSheet IsNot Nothing Then
             ' The whole target row is set to text format before any value is written, so Excel
@@ -19,6 +19,9 @@ Partial Public Class NewRule_Frm
             ' leading zeros.
             Globals.Ribbons.Ribbon1.SettingsSheet.Rows(NewRuleRowNum).numberformat = "@"
         End If
+        ' From here a failed read or write stops the save with a message, and the input stays on
+        ' the form instead of being cleared as if saved.
+        On Error GoTo SaveFailed
         ' Items 0 to 5 map to RT1 to RT6, and only the first selected one in that order is
         ' handled. With none selected nothing is checked or written, but the form may still close
         ' below.
@@ -424,5 +427,9 @@ Partial Public Class NewRule_Frm
         ' Every failed check exits before this point. The form therefore closes only after a save
         ' attempt, or when no rule kind is selected, and only when KeepOpen is False.
         If Not KeepOpen Then Me.Close()
+        Exit Sub
+
+SaveFailed:
+        MsgBox("The rule could not be saved. Please check the data and try again!", MsgBoxStyle.OkOnly, "CATEGORY")
     End Sub
 End Class

@@ -146,7 +146,7 @@ Partial Public Class NewRule_Frm
     Private Sub RT2ColorSelection_Lvw_SelectedIndexChanged(sender As Object, e As EventArgs) Handles RT2ColorSelection_Lvw.SelectedIndexChanged
         On Error Resume Next
 
-        If RT2ColorSelection_Lvw.SelectedItems IsNot Nothing Then
+        If RT2ColorSelection_Lvw.SelectedItems.Count > 0 Then
             RT2ValueCancelFilter_Btn.Visible = True
         End If
 
@@ -311,7 +311,7 @@ hide:
 
     End Sub
 
-    Private Sub RT2Value_Txt_GotFocus(sender As Object, e As EventArgs) Handles RT2Value_Txt.GotFocus
+    Private Sub RT2Value_Txt_GotFocus(sender As Object, e As EventArgs)
 
         On Error Resume Next
 
@@ -420,18 +420,21 @@ hide:
 
         If Globals.Ribbons.Ribbon1.DataRange IsNot Nothing And RT1Column1_Cbx.SelectedItem IsNot Nothing Then
             RT1Value1_Lbx.Items.Clear()
-            ' Starts at row 2 because row 1 of DataRange holds the headers. SelectedIndex + 1
-            ' assumes the combo lists the columns in DataRange order.
+            ' Starts at row 2 because row 1 of DataRange holds the headers. The combo leaves out
+            ' the category column, so from its position on the column is one further right, as
+            ' in PopulateRT1Values1.
+            Dim rCol As Integer = RT1Column1_Cbx.SelectedIndex + 1
+            If CatColumnPos <> 0 And rCol >= CatColumnPos Then rCol = rCol + 1
             For i = 2 To Globals.Ribbons.Ribbon1.DataRange.Rows.Count
-                If Globals.Ribbons.Ribbon1.DataRange.Cells(i, RT1Column1_Cbx.SelectedIndex + 1).value IsNot Nothing Then
-                    If Globals.Ribbons.Ribbon1.DataRange.Cells(i, RT1Column1_Cbx.SelectedIndex + 1).value Is Nothing Then
-                        blank = True
-                    End If
+                If Globals.Ribbons.Ribbon1.DataRange.Cells(i, rCol).value Is Nothing Then
+                    blank = True
+                End If
+                If Globals.Ribbons.Ribbon1.DataRange.Cells(i, rCol).value IsNot Nothing Then
                     ' CompareMethod.Text makes the match case-insensitive. An empty filter text
                     ' matches every non-empty cell, because InStr returns 1 for an empty search
                     ' string.
-                    If InStr(Globals.Ribbons.Ribbon1.DataRange.Cells(i, RT1Column1_Cbx.SelectedIndex + 1).value, RT1Value1_Txt.Text, CompareMethod.Text) <> 0 Then
-                        RT1Value1_Lbx.Items.Add(Globals.Ribbons.Ribbon1.DataRange.Cells(i, RT1Column1_Cbx.SelectedIndex + 1).value)
+                    If InStr(Globals.Ribbons.Ribbon1.DataRange.Cells(i, rCol).value, RT1Value1_Txt.Text, CompareMethod.Text) <> 0 Then
+                        RT1Value1_Lbx.Items.Add(Globals.Ribbons.Ribbon1.DataRange.Cells(i, rCol).value)
                     End If
                 End If
             Next i
@@ -476,14 +479,18 @@ hide:
 
             RT1Value2_Lbx.Items.Clear()
 
-            ' Same filling as the first value list, but for the second column combo and its list.
+            ' Same filling as the first value list, but for the second column combo and its list,
+            ' whose first item is empty, so SelectedIndex is already the column, as in
+            ' PopulateRT1Values2.
+            Dim rCol As Integer = RT1Column2_Cbx.SelectedIndex
+            If CatColumnPos <> 0 And rCol >= CatColumnPos Then rCol = rCol + 1
             For i = 2 To Globals.Ribbons.Ribbon1.DataRange.Rows.Count
-                If Globals.Ribbons.Ribbon1.DataRange.Cells(i, RT1Column2_Cbx.SelectedIndex + 1).value IsNot Nothing Then
-                    If Globals.Ribbons.Ribbon1.DataRange.Cells(i, RT1Column2_Cbx.SelectedIndex + 1).value Is Nothing Then
-                        blank = True
-                    End If
-                    If InStr(Globals.Ribbons.Ribbon1.DataRange.Cells(i, RT1Column2_Cbx.SelectedIndex + 1).value, RT1Value2_Txt.Text, CompareMethod.Text) <> 0 Then
-                        RT1Value2_Lbx.Items.Add(Globals.Ribbons.Ribbon1.DataRange.Cells(i, RT1Column2_Cbx.SelectedIndex + 1).value)
+                If Globals.Ribbons.Ribbon1.DataRange.Cells(i, rCol).value Is Nothing Then
+                    blank = True
+                End If
+                If Globals.Ribbons.Ribbon1.DataRange.Cells(i, rCol).value IsNot Nothing Then
+                    If InStr(Globals.Ribbons.Ribbon1.DataRange.Cells(i, rCol).value, RT1Value2_Txt.Text, CompareMethod.Text) <> 0 Then
+                        RT1Value2_Lbx.Items.Add(Globals.Ribbons.Ribbon1.DataRange.Cells(i, rCol).value)
                     End If
                 End If
             Next i

@@ -34,14 +34,14 @@ Partial Public Class NewRule_Frm
         End If
 
         ' Blocks repeated leading zeros. With the caret after the first character, "0" is refused
-        ' when the whole text reads as zero, so "0" cannot become "00". After "-0" a further "0"
-        ' is refused too.
+        ' when the whole text reads as zero, so "0" cannot become "00"; a lone "-" reads as no
+        ' number, so "-0" can be typed. After "-0" a further "0" is refused too.
         If e.KeyChar = "0" Then
             If TmpTbx.SelectionStart = 0 Then
                 e.Handled = False
             Else
                 If TmpTbx.SelectionStart = 1 Then
-                    If CDbl(Mid$(TmpTbx.Text, 1)) = 0 Then
+                    If IsNumeric(TmpTbx.Text) AndAlso CDbl(Mid$(TmpTbx.Text, 1)) = 0 Then
                         e.Handled = True
                     End If
                 ElseIf TmpTbx.SelectionStart = 2 Then

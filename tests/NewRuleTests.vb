@@ -138,6 +138,77 @@ Public Class NewRuleTests
     End Sub
 
     <Fact>
+    Public Sub A_rule_that_cannot_be_written_says_so_and_stays_on_the_form()
+        Dim s = Categorised()
+        ' Rows 2 to 1000 of the block are all taken, so no row is left for a new rule.
+        For r = 2 To 1000
+            s.Settings.Cells(r, 1).Value = "RT1"
+        Next
+        Dim kept As String = Nothing
+        Using d As New Dialogs(Dialogs.OnForm(Of NewRule_Frm)(Sub(f)
+                                                                  Control(Of ListView)(f, "RulesList_Lvw").Items(2).Selected = True
+                                                                  Control(Of TextBox)(f, "RT3Name_Txt").Text = "Ps"
+                                                                  Pick(f, "RT3Column1_Cbx", "Name")
+                                                                  Pick(f, "RT3Condition1_Cbx", "begins with")
+                                                                  Control(Of TextBox)(f, "RT3Value1_Txt").Text = "p"
+                                                                  Dialogs.Click(f, "Save_Btn")
+                                                                  kept = f.Visible & " " & Control(Of TextBox)(f, "RT3Name_Txt").Text
+                                                                  Dialogs.Click(f, "Cancel_Btn")
+                                                              End Sub),
+                               Dialogs.Press("OK"),
+                               Dialogs.OnForm(Of RulesManager_Frm)(Sub(f) f.Close()))
+            s.Click("NewCategory_Btn")
+            Assert.Equal({"The rule could not be saved. Please check the data and try again!"}, d.Messages)
+        End Using
+        Assert.Equal("True Ps", kept)
+    End Sub
+
+    <Fact>
+    Public Sub The_value_lists_filter_the_chosen_column_and_offer_blank_without_a_filter()
+        Dim s = Categorised()
+        s.Sheet.Range("B3").Value = Nothing
+        Dim lists As New List(Of String)
+        Using d As New Dialogs(Dialogs.OnForm(Of NewRule_Frm)(Sub(f)
+                                                                  Control(Of ListView)(f, "RulesList_Lvw").Items(0).Selected = True
+                                                                  For Each n In {"1", "2"}
+                                                                      Pick(f, "RT1Column" & n & "_Cbx", "Kind")
+                                                                      For Each filterText In {"x", ""}
+                                                                          Control(Of TextBox)(f, "RT1Value" & n & "_Txt").Text = filterText
+                                                                          lists.Add(String.Join(",", Control(Of CheckedListBox)(f, "RT1Value" & n & "_Lbx").Items.Cast(Of Object)()))
+                                                                      Next
+                                                                  Next
+                                                                  Dialogs.Click(f, "Cancel_Btn")
+                                                              End Sub),
+                               Dialogs.OnForm(Of RulesManager_Frm)(Sub(f) f.Close()))
+            s.Click("NewCategory_Btn")
+        End Using
+        Assert.Equal({"x", "x,blank", "x", "x,blank"}, lists)
+    End Sub
+
+    <Fact>
+    Public Sub The_outcome_box_takes_a_negative_fraction_typed_key_by_key()
+        Dim s = Categorised()
+        Dim typed As String = Nothing
+        Using d As New Dialogs(Dialogs.OnForm(Of NewRule_Frm)(Sub(f)
+                                                                  Control(Of ListView)(f, "RulesList_Lvw").Items(3).Selected = True
+                                                                  Control(Of RadioButton)(f, "RT4OperationComp_Rbn").Checked = True
+                                                                  Dim box = Control(Of TextBox)(f, "RT4Value_Txt")
+                                                                  Dim onKeyPress = GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                                                  For Each key In "-0.5"
+                                                                      Dim press As New KeyPressEventArgs(key)
+                                                                      onKeyPress.Invoke(box, {press})
+                                                                      If Not press.Handled Then box.SelectedText = key
+                                                                  Next
+                                                                  typed = box.Text
+                                                                  Dialogs.Click(f, "Cancel_Btn")
+                                                              End Sub),
+                               Dialogs.OnForm(Of RulesManager_Frm)(Sub(f) f.Close()))
+            s.Click("NewCategory_Btn")
+        End Using
+        Assert.Equal("-0.5", typed)
+    End Sub
+
+    <Fact>
     Public Sub New_Category_without_a_data_range_says_so_and_opens_the_manager()
         Dim s As New Session(Data)
         Dim managerShown = False

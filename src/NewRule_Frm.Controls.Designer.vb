@@ -1,6 +1,65 @@
 Partial Class NewRule_Frm
     Inherits System.Windows.Forms.Form
 
+    Friend WithEvents RulesList_Lvw As System.Windows.Forms.ListView
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents RuleType_Pnl As System.Windows.Forms.Panel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Rule_Pnl As System.Windows.Forms.Panel
+    Friend WithEvents RT1_Pnl As System.Windows.Forms.Panel
+    Friend WithEvents RT1Name_Txt As System.Windows.Forms.TextBox
+    Friend WithEvents RT1Name_Lbl As System.Windows.Forms.Label
+    Friend WithEvents RT1Type_Lbl As System.Windows.Forms.Label
+    Friend WithEvents RT1Desc_Lbl As System.Windows.Forms.Label
+    Friend WithEvents RT1Desc_Rtx As System.Windows.Forms.RichTextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents RT1Condition1_Cbx As System.Windows.Forms.ComboBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents RT1Column1_Cbx As System.Windows.Forms.ComboBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents RT1Value1_Lbx As System.Windows.Forms.CheckedListBox
+    Friend WithEvents RT1Value1_Txt As System.Windows.Forms.TextBox
+    Friend WithEvents RT1Value1_Btn As System.Windows.Forms.Button
+    Friend WithEvents RT1ValueCancelFilter1_Btn As System.Windows.Forms.Button
+    Friend WithEvents Cancel_Btn As System.Windows.Forms.Button
+    Friend WithEvents Save_Btn As System.Windows.Forms.Button
+    Friend WithEvents SaveKeepOpen_Btn As System.Windows.Forms.Button
+    Friend WithEvents RT2_Pnl As System.Windows.Forms.Panel
+    Friend WithEvents RT2ColorSelection_Lvw As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents RT2ValueCancelFilter_Btn As System.Windows.Forms.Button
+    Friend WithEvents RT2Value_Btn As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents RT2Condition_Cbx As System.Windows.Forms.ComboBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents RT2Column_Cbx As System.Windows.Forms.ComboBox
+    Friend WithEvents RT2Desc_Rtx As System.Windows.Forms.RichTextBox
+    Friend WithEvents RT2Desc_Lbl As System.Windows.Forms.Label
+    Friend WithEvents RT2Name_Txt As System.Windows.Forms.TextBox
+    Friend WithEvents RT2Name_Lbl As System.Windows.Forms.Label
+    Friend WithEvents RT2Type_Lbl As System.Windows.Forms.Label
+    Friend WithEvents RT2Value_Txt As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents RT2ColorType_Cbx As System.Windows.Forms.ComboBox
+    Friend WithEvents RT3_Pnl As System.Windows.Forms.Panel
+    Friend WithEvents RT3Value1_Txt As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents RT3Condition1_Cbx As System.Windows.Forms.ComboBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents RT3Column1_Cbx As System.Windows.Forms.ComboBox
+    Friend WithEvents RT3Desc_Rtx As System.Windows.Forms.RichTextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents RT3Name_Txt As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents RT3ValueCancelFilter1_Btn As System.Windows.Forms.Button
+    Friend WithEvents RT4_Pnl As System.Windows.Forms.Panel
+    Friend WithEvents RT4ValueCancelFilter_Btn As System.Windows.Forms.Button
+    Friend WithEvents RT4Column2_Lbl As System.Windows.Forms.Label
     Friend WithEvents RT4Column2_Cbx As System.Windows.Forms.ComboBox
     Friend WithEvents RT4Condition1_Cbx As System.Windows.Forms.ComboBox
     Friend WithEvents RT4Column1_Lbl As System.Windows.Forms.Label
@@ -61,6 +120,4 @@ Partial Class NewRule_Frm
     Friend WithEvents RT4Value_Txt As System.Windows.Forms.TextBox
     Friend WithEvents LookupCol1_Lbl As System.Windows.Forms.Label
     Friend WithEvents Label16 As System.Windows.Forms.Label
-
-
 End Class

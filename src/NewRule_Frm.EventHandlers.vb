@@ -156,7 +156,7 @@ Partial Public Class NewRule_Frm
     ' TYPE 3 ITEMS
 
 
-    Private Sub RT3Value_Txt_TextChanged(sender As Object, e As EventArgs) Handles RT3Value1_Txt.TextChanged
+    Private Sub RT3Value1_Txt_TextChanged(sender As Object, e As EventArgs) Handles RT3Value1_Txt.TextChanged
 
         On Error Resume Next
 
@@ -167,7 +167,7 @@ Partial Public Class NewRule_Frm
         End If
     End Sub
 
-    Private Sub RT3ValueCancelFilter_Btn_Click(sender As Object, e As EventArgs) Handles RT3ValueCancelFilter1_Btn.Click
+    Private Sub RT3ValueCancelFilter1_Btn_Click(sender As Object, e As EventArgs) Handles RT3ValueCancelFilter1_Btn.Click
 
         On Error Resume Next
 
@@ -178,7 +178,7 @@ Partial Public Class NewRule_Frm
 
     ' TYPE 4 ITEMS
 
-    Private Sub RT4Equals_Txt_TextChanged(sender As Object, e As EventArgs) Handles RT4Value_Txt.TextChanged
+    Private Sub RT4Value_Txt_TextChanged(sender As Object, e As EventArgs) Handles RT4Value_Txt.TextChanged
 
         On Error Resume Next
 
@@ -589,7 +589,7 @@ hide:
         End If
     End Sub
 
-    Private Sub RT2Value1_Txt_Enter(sender As Object, e As EventArgs) Handles RT1Value2_Txt.Enter
+    Private Sub RT1Value2_Txt_Enter(sender As Object, e As EventArgs) Handles RT1Value2_Txt.Enter
 
         On Error Resume Next
         RT1Value2_Lbx.Visible = True

@@ -404,19 +404,17 @@ Nxt:
     End Sub
 
     Function GetRGBFromLong(longColor As Long) As String
-        Dim res As String
         Dim red As String
         Dim green As String
         Dim blue As String
 
-        ' Splits the value into high, middle and low bytes with integer division. For 65535 that
-        ' gives 0, 255, 255.
-        red = longColor \ 65536          'get red portion of color fixed for long color
-        green = (longColor - red * 65536) \ 256     'get green portion of color fixed for long color
-        blue = longColor - red * 65536 - green * 256     'get blue portion of color fixed for long color
+        ' Excel keeps blue in the high byte, green in the middle one and red in the low one. For
+        ' 65535 that gives blue 0, green 255, red 255.
+        blue = longColor \ 65536          'get blue portion of color fixed for long color
+        green = (longColor - blue * 65536) \ 256     'get green portion of color fixed for long color
+        red = longColor - blue * 65536 - green * 256     'get red portion of color fixed for long color
         ' "R,G,B"
-        res = blue & "," & green & "," & red
-        GetRGBFromLong = res
+        GetRGBFromLong = red & "," & green & "," & blue
 
     End Function
 
@@ -436,7 +434,7 @@ Nxt:
 
 #Region "List Buttons and Boxes"
 
-    Private Sub RT1Value_Btn_Click(sender As Object, e As EventArgs) Handles RT1Value1_Btn.Click
+    Private Sub RT1Value1_Btn_Click(sender As Object, e As EventArgs) Handles RT1Value1_Btn.Click
         On Error Resume Next
         If RulesList_Lvw.Items(0).Selected Then
             If RT1Value1_Lbx.Visible = True Then
@@ -449,7 +447,7 @@ Nxt:
 
     End Sub
 
-    Private Sub RT1Value_Lbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles RT1Value1_Lbx.SelectedIndexChanged
+    Private Sub RT1Value1_Lbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles RT1Value1_Lbx.SelectedIndexChanged
         On Error Resume Next
         ' The cancel button is only offered once a value has actually been picked.
         If RT1Value1_Lbx.SelectedItem IsNot Nothing Then
@@ -480,7 +478,7 @@ Nxt:
     ''' <summary>
     ''' Clicking the panel background closes the open drop-down lists.
     ''' </summary>
-    Private Sub CellsValues_Pnl_Click(sender As Object, e As EventArgs) Handles RT1_Pnl.Click
+    Private Sub RT1_Pnl_Click(sender As Object, e As EventArgs) Handles RT1_Pnl.Click
         On Error Resume Next
         RT1Value1_Lbx.Visible = False
         RT2ColorSelection_Lvw.Visible = False
@@ -605,20 +603,20 @@ Nxt:
 
     Private Sub NewRule_Frm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         On Error Resume Next
-        Dim TimeOutFrm As New RulesManager_Frm
+        Dim NewManager As New RulesManager_Frm
         ' With an owner, the hidden owner is shown again, which reloads its list, and the new
         ' manager is not needed. Otherwise a new rules manager is opened modally.
         If Me.Owner IsNot Nothing Then
             Me.Owner.Visible = True
             Me.Hide()
-            TimeOutFrm.Dispose()
+            NewManager.Dispose()
             Me.Close()
         Else
-            TimeOutFrm.PopulateGrid()
+            NewManager.PopulateGrid()
             ' ShowDialog blocks, so the hide is queued and runs inside the dialog's message loop,
             ' after the manager has opened.
             BeginInvoke(New MethodInvoker(AddressOf delayedHide))
-            TimeOutFrm.ShowDialog()
+            NewManager.ShowDialog()
             Me.Close()
         End If
 

@@ -142,8 +142,8 @@ Partial Public Class NewRule_Frm
                 Exit Sub
             End If
             Dim ColorCode As Excel.XlColorIndex
-            For Color = 0 To RT2ColorSelection_Lvw.Items.Count - 1
-                If RT2ColorSelection_Lvw.Items(Color).Checked = True Then
+            For ColorNum = 0 To RT2ColorSelection_Lvw.Items.Count - 1
+                If RT2ColorSelection_Lvw.Items(ColorNum).Checked = True Then
                     GoTo 20
                 End If
             Next
@@ -163,12 +163,12 @@ Partial Public Class NewRule_Frm
                 ' so the stored list always opens with a comma. For example, pure red and pure
                 ' yellow give ",255,65535".
                 Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value = ""
-                For Color = 0 To RT2ColorSelection_Lvw.Items.Count - 1
-                    If RT2ColorSelection_Lvw.Items(Color).Checked = True Then
+                For ColorNum = 0 To RT2ColorSelection_Lvw.Items.Count - 1
+                    If RT2ColorSelection_Lvw.Items(ColorNum).Checked = True Then
                         ' ToWin32 packs the colour as red + green*256 + blue*65536, so pure red
                         ' gives 255. Held in an XlColorIndex variable, such a value matches no
                         ' named member, so ToString writes it as digits.
-                        ColorCode = System.Drawing.ColorTranslator.ToWin32(RT2ColorSelection_Lvw.Items(Color).BackColor)
+                        ColorCode = System.Drawing.ColorTranslator.ToWin32(RT2ColorSelection_Lvw.Items(ColorNum).BackColor)
                         Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value = _
                             Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value & "," & _
                             ColorCode.ToString

@@ -257,8 +257,8 @@ Partial Public Class Ribbon1
             MsgBox("Please select Data Range first", Buttons:=vbOKOnly, Title:="CATEGORY")
             Globals.Ribbons.Ribbon1.RulesManager.ShowDialog()
         Else
-            Dim n As New NewRule_Frm
-            n.ShowDialog()
+            Dim NewRule As New NewRule_Frm
+            NewRule.ShowDialog()
         End If
     End Sub
     Private Sub Button1_Click(sender As Object, e As RibbonControlEventArgs)

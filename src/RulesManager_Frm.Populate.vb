@@ -10,9 +10,9 @@ Partial Public Class RulesManager_Frm
         ' The overall percentage treats RuleNum - 2 rules as done. For example, RuleNum 3,
         ' NumOfRules 4, TotalRows 100 and Current_Row 50 give (1*100 + 50) / 400 * 100 = 37.5,
         ' which is stored in the Long as 38.
-        Dim CurrentRuleCycII As Integer = RuleNum - 1
+        Dim CurrentRule As Integer = RuleNum - 1
         'Update Overall Rules Calculation Progress Bar
-        OverallProgress = ((((CurrentRuleCycII - 1) * TotalRows) + Current_Row) / (NumOfRules * TotalRows)) * 100
+        OverallProgress = ((((CurrentRule - 1) * TotalRows) + Current_Row) / (NumOfRules * TotalRows)) * 100
         If OverallProgress >= 100 Then
             OverallProgress_Prb.Value = 100
             Application.DoEvents()
@@ -30,7 +30,7 @@ Partial Public Class RulesManager_Frm
             ' on the form can also be handled during these calls.
             Application.DoEvents()
             'Update Rule Progress Label
-            RuleProgress_Lbl.Text = "Rule " & CStr(CurrentRuleCycII)
+            RuleProgress_Lbl.Text = "Rule " & CStr(CurrentRule)
             'Refresh Rule Progress Bar
             RuleProgress_Prb.Refresh()
             'Update Overall Progress bar

@@ -44,22 +44,22 @@ Partial Public Class RulesManager_Frm
             End If
         Next Checkbox
 
-        Dim RulesList_Frm As New NewRule_Frm
+        Dim EditRule_Frm As New NewRule_Frm
         Me.Hide()
-        RulesList_Frm.Owner = Me
+        EditRule_Frm.Owner = Me
 
         ' NewRuleRowNum 0 tells the edit form to open the "Other" rule. Any other rule passes its
         ' sheet row, e.g. grid row 3 gives row 5.
         If RulesGrid_Dgv(1, RuleIndex).Value = "Other" Then
-            RulesList_Frm.NewRuleRowNum = 0
+            EditRule_Frm.NewRuleRowNum = 0
         Else
-            RulesList_Frm.NewRuleRowNum = RuleIndex + 2
+            EditRule_Frm.NewRuleRowNum = RuleIndex + 2
         End If
 
-        RulesList_Frm.EditMode = True
-        RulesList_Frm.RulesList_Lvw.Enabled = False
-        RulesList_Frm.ShowDialog(ParentForm)
-        RulesList_Frm.Dispose()
+        EditRule_Frm.EditMode = True
+        EditRule_Frm.RulesList_Lvw.Enabled = False
+        EditRule_Frm.ShowDialog(ParentForm)
+        EditRule_Frm.Dispose()
 
     End Sub
 
@@ -79,27 +79,27 @@ Partial Public Class RulesManager_Frm
         Else
             RuleIndex = e.RowIndex
 
-            Dim RulesList_Frm As New NewRule_Frm
-            RulesList_Frm.Owner = Me
+            Dim EditRule_Frm As New NewRule_Frm
+            EditRule_Frm.Owner = Me
             If RulesGrid_Dgv(1, e.RowIndex).Value = "Other" Then
-                RulesList_Frm.NewRuleRowNum = 0
+                EditRule_Frm.NewRuleRowNum = 0
             Else
-                RulesList_Frm.NewRuleRowNum = RuleIndex + 2
+                EditRule_Frm.NewRuleRowNum = RuleIndex + 2
             End If
-            RulesList_Frm.EditMode = True
-            RulesList_Frm.RulesList_Lvw.Enabled = False
+            EditRule_Frm.EditMode = True
+            EditRule_Frm.RulesList_Lvw.Enabled = False
             ' The posted call runs once ShowDialog's modal loop is pumping messages, so this form
             ' hides only after the edit dialog is up.
             BeginInvoke(New MethodInvoker(AddressOf delayedHide))
-            If RulesList_Frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            If EditRule_Frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             End If
-            RulesList_Frm.Dispose()
+            EditRule_Frm.Dispose()
         End If
     End Sub
 
     Private Sub DeleteRule_Btn_Click(sender As Object, e As EventArgs) Handles DeleteRule_Btn.Click
         On Error Resume Next
-        Dim nEndRule As Integer
+        Dim BlankRow As Integer
         Dim RowIndex As Integer
 
         For Checkbox As Integer = 0 To RulesGrid_Dgv.Rows.Count - 1
@@ -123,24 +123,24 @@ Partial Public Class RulesManager_Frm
         ' Sheet rows 2 to RowCount+1 hold the grid's rules. Each row moves up into the first blank
         ' rule row above it (its 11 cells copied, the source row then blanked), so the rules keep
         ' their order.
-        For Column = 2 To RulesGrid_Dgv.Rows.Count - 1 + 2
-            For Rule = 2 To RulesGrid_Dgv.Rows.Count - 1 + 2
-                If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(Rule, Globals.Ribbons.Ribbon1.CategorySheetIndex).Value = "" Then
-                    nEndRule = Rule
+        For RuleRow = 2 To RulesGrid_Dgv.Rows.Count - 1 + 2
+            For Row = 2 To RulesGrid_Dgv.Rows.Count - 1 + 2
+                If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(Row, Globals.Ribbons.Ribbon1.CategorySheetIndex).Value = "" Then
+                    BlankRow = Row
                     Exit For
                 End If
-            Next Rule
+            Next Row
 
 100:
-            ' nEndRule is zero only until a blank row has been found. A row never moves down into
+            ' BlankRow is zero only until a blank row has been found. A row never moves down into
             ' a blank row below it.
-            If nEndRule > 0 And nEndRule < Column Then
+            If BlankRow > 0 And BlankRow < RuleRow Then
                 For ColumnIndex = Globals.Ribbons.Ribbon1.CategorySheetIndex To Globals.Ribbons.Ribbon1.CategorySheetIndex + 10  'Loop through the columns
-                    Globals.Ribbons.Ribbon1.SettingsSheet.Cells(nEndRule, ColumnIndex).Value = Globals.Ribbons.Ribbon1.SettingsSheet.Cells(Column, ColumnIndex).Value
-                    Globals.Ribbons.Ribbon1.SettingsSheet.Cells(Column, ColumnIndex).Value = ""
+                    Globals.Ribbons.Ribbon1.SettingsSheet.Cells(BlankRow, ColumnIndex).Value = Globals.Ribbons.Ribbon1.SettingsSheet.Cells(RuleRow, ColumnIndex).Value
+                    Globals.Ribbons.Ribbon1.SettingsSheet.Cells(RuleRow, ColumnIndex).Value = ""
                 Next ColumnIndex
             End If
-        Next Column
+        Next RuleRow
 
         PopulateGrid()
         UpdateButtons()
@@ -364,19 +364,19 @@ debug:
             e.Handled = 1
             RuleIndex = RulesGrid_Dgv.CurrentRow.Index
 
-            Dim RulesList_Frm As New NewRule_Frm
-            RulesList_Frm.Owner = Me
+            Dim EditRule_Frm As New NewRule_Frm
+            EditRule_Frm.Owner = Me
             If RulesGrid_Dgv(1, RulesGrid_Dgv.CurrentRow.Index).Value = "Other" Then
-                RulesList_Frm.NewRuleRowNum = 0
+                EditRule_Frm.NewRuleRowNum = 0
             Else
-                RulesList_Frm.NewRuleRowNum = RuleIndex + 2
+                EditRule_Frm.NewRuleRowNum = RuleIndex + 2
             End If
-            RulesList_Frm.EditMode = True
-            RulesList_Frm.RulesList_Lvw.Enabled = False
+            EditRule_Frm.EditMode = True
+            EditRule_Frm.RulesList_Lvw.Enabled = False
             BeginInvoke(New MethodInvoker(AddressOf delayedHide))
-            If RulesList_Frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            If EditRule_Frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             End If
-            RulesList_Frm.Dispose()
+            EditRule_Frm.Dispose()
         End If
     End Sub
 End Class

@@ -393,15 +393,12 @@ hide:
     Private Sub NewRule_Frm_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         On Error Resume Next
-        Dim x As Integer
 
         If e.KeyCode = Keys.Escape Then
 
             ' GIVE USER AN OPTION IN CASE HE/SHE KEEP IT BY MISTAKE
-            x = MsgBox("Are you sure you want to quit and close the Rule Form?", vbYesNoCancel, "CATEGORY")
-
-            ' 6 is the Yes result. No and Cancel both keep the form open.
-            If x = 6 Then
+            ' No and Cancel both keep the form open.
+            If MsgBox("Are you sure you want to quit and close the Rule Form?", vbYesNoCancel, "CATEGORY") = vbYes Then
                 Close()
             End If
 

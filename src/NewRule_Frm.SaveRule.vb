@@ -42,20 +42,20 @@ Partial Public Class NewRule_Frm
 
         If RulesList_Lvw.Items.Item(0).Selected Then
             If RT1Name_Txt.Text = "" Then
-                MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", 0, "CATEGORY")
+                MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", MsgBoxStyle.OkOnly, "CATEGORY")
                 RT1Name_Txt.Focus()
                 Exit Sub
             End If
             If RT1Column1_Cbx.SelectedItem = Nothing Then
-                MsgBox("Please select the column name related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select the column name related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
             If RT1Condition1_Cbx.SelectedItem = Nothing Then
-                MsgBox("Please select the condition related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select the condition related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
             If RT1Value1_Lbx.CheckedItems.Count = 0 Then
-                MsgBox("Please select the values related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select the values related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
 
@@ -65,11 +65,11 @@ Partial Public Class NewRule_Frm
 
                 Else
                     If RT1Condition2_Cbx.SelectedItem = Nothing Then
-                        MsgBox("Please select column 2 condition related to this rule!", 0, "CATEGORY")
+                        MsgBox("Please select column 2 condition related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                         Exit Sub
                     End If
                     If RT1Value2_Lbx.CheckedItems.Count = 0 Then
-                        MsgBox("Please select column 2 values related to this rule!", 0, "CATEGORY")
+                        MsgBox("Please select column 2 values related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                         Exit Sub
                     End If
                 End If
@@ -128,24 +128,24 @@ Partial Public Class NewRule_Frm
 
 
             If RT2Name_Txt.Text = "" Then
-                MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", 0, "CATEGORY")
+                MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", MsgBoxStyle.OkOnly, "CATEGORY")
                 RT2Name_Txt.Focus()
                 Exit Sub
             End If
             If RT2Column_Cbx.SelectedItem = Nothing Then
-                MsgBox("Please select the column name related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select the column name related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
             If RT2ColorType_Cbx.SelectedItem = Nothing Then
-                MsgBox("Please select the type: cell color or font color", 0, "CATEGORY")
+                MsgBox("Please select the type: cell color or font color", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
             If RT2Condition_Cbx.SelectedItem = Nothing Then
-                MsgBox("Please select the condition related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select the condition related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
             If RT2ColorSelection_Lvw.CheckedItems.Count = 0 Then
-                MsgBox("Please select the colors from the color dropdown box!", 0, "CATEGORY")
+                MsgBox("Please select the colors from the color dropdown box!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             Else
 
@@ -181,20 +181,20 @@ Partial Public Class NewRule_Frm
 
         ElseIf RulesList_Lvw.Items.Item(2).Selected Then
             If RT3Name_Txt.Text = "" Then
-                MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", 0, "CATEGORY")
+                MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", MsgBoxStyle.OkOnly, "CATEGORY")
                 RT3Name_Txt.Focus()
                 Exit Sub
             End If
             If RT3Column1_Cbx.SelectedItem = Nothing Then
-                MsgBox("Please select the column name related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select the column name related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
             If RT3Condition1_Cbx.SelectedItem = Nothing Then
-                MsgBox("Please select the condition related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select the condition related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
             If RT3Value1_Txt.Text = "" Then
-                MsgBox("Please select the values related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select the values related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 RT3Value1_Txt.Focus()
                 Exit Sub
             End If
@@ -203,11 +203,11 @@ Partial Public Class NewRule_Frm
                 If RT3Column2_Cbx.SelectedIndex = 0 Then
                 Else
                     If RT3Condition2_Cbx.SelectedItem = Nothing Then
-                        MsgBox("Please select column 2 condition related to this rule!", 0, "CATEGORY")
+                        MsgBox("Please select column 2 condition related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                         Exit Sub
                     End If
                     If RT3Value2_Txt.Text = "" Then
-                        MsgBox("Please select column 2 values related to this rule!", 0, "CATEGORY")
+                        MsgBox("Please select column 2 values related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                         Exit Sub
                     End If
                 End If
@@ -242,33 +242,33 @@ Partial Public Class NewRule_Frm
 
         ElseIf RulesList_Lvw.Items.Item(3).Selected Then
             If RT4Name_Txt.Text = "" Then
-                MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", 0, "CATEGORY")
+                MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", MsgBoxStyle.OkOnly, "CATEGORY")
                 RT4Name_Txt.Focus()
                 Exit Sub
             End If
             If RT4Column1_Cbx.SelectedItem = Nothing Then
-                MsgBox("Please select column 1 name related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select column 1 name related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
             If RT4Column2_Cbx.SelectedItem = Nothing Then
-                MsgBox("Please select column 2 name related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select column 2 name related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
             ' At least one of the condition or the operator must be chosen. The checks that follow
             ' depend on which comparison mode is checked.
             If RT4Condition1_Cbx.SelectedItem = Nothing AndAlso RT4Operator_Cbx.SelectedItem = Nothing Then
-                MsgBox("Please select the condition or the operator related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select the condition or the operator related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
             ' Operator mode also needs the expected outcome in RT4Value_Txt.
             If RT4OperationComp_Rbn.Checked = True Then
                 If RT4Operator_Cbx.SelectedItem Is Nothing Then
-                    MsgBox("Please select the operator that should be applied to this rule!", 0, "CATEGORY")
+                    MsgBox("Please select the operator that should be applied to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                     RT4Value_Txt.Focus()
                     Exit Sub
                 End If
                 If RT4Value_Txt.Text = "" Then
-                    MsgBox("Please select the expected outcome from this operation related to this rule!", 0, "CATEGORY")
+                    MsgBox("Please select the expected outcome from this operation related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                     RT4Value_Txt.Focus()
                     Exit Sub
                 End If
@@ -301,12 +301,12 @@ Partial Public Class NewRule_Frm
 
         ElseIf RulesList_Lvw.Items.Item(4).Selected Then
             If RT5Name_Txt.Text = "" Then
-                MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", 0, "CATEGORY")
+                MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", MsgBoxStyle.OkOnly, "CATEGORY")
                 RT5Name_Txt.Focus()
                 Exit Sub
             End If
             If RT5Column1_Cbx.SelectedItem = Nothing Then
-                MsgBox("Please select column 1 name related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select column 1 name related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
             ' When the first condition index is 0, a column 2 condition is required. Depending on
@@ -316,24 +316,24 @@ Partial Public Class NewRule_Frm
                 If Not RT5Condition2_Cbx.SelectedItem Is Nothing Then
                     If RT5Column2_Rbt.Checked = True Then
                         If RT5Column2_Cbx.SelectedItem = Nothing Then
-                            MsgBox("Please select column 2 name related to this rule!", 0, "CATEGORY")
+                            MsgBox("Please select column 2 name related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                             Exit Sub
                         End If
                     ElseIf RT5Value_Rbt.Checked = True Then
                         If RT5Value_Txt.Text = "" Then
-                            MsgBox("Please select the expected outcome from this operation related to this rule!", 0, "CATEGORY")
+                            MsgBox("Please select the expected outcome from this operation related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                             RT5Value_Txt.Focus()
                             Exit Sub
                         End If
                     End If
                 Else
-                    MsgBox("Please select the condition for column 2 comparison related to this rule!", 0, "CATEGORY")
+                    MsgBox("Please select the condition for column 2 comparison related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                     Exit Sub
                 End If
             End If
 
             If RT5LookupRange_Txt.Text = "" Then
-                MsgBox("Please select the lookup range related to this rule!", 0, "CATEGORY")
+                MsgBox("Please select the lookup range related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 RT5LookupRange_Txt.Focus()
                 Exit Sub
             End If
@@ -341,7 +341,7 @@ Partial Public Class NewRule_Frm
             ' The text is checked before Range() is called, so Range() only receives text that
             ' passed CheckRangeValidity.
             If CheckRangeValidity(RT5LookupRange_Txt.Text) = False Then
-                MsgBox("Please enter a valid lookup range!", 0, "CATEGORY")
+                MsgBox("Please enter a valid lookup range!", MsgBoxStyle.OkOnly, "CATEGORY")
                 RT5LookupRange_Txt.Focus()
                 Exit Sub
             End If
@@ -408,7 +408,7 @@ Partial Public Class NewRule_Frm
         Else
             If RulesList_Lvw.Items.Item(5).Selected Then
                 If RT6Name_Txt.Text = "" Then
-                    MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", 0, "CATEGORY")
+                    MsgBox("Please enter the name of the rule as how you want it to appear in the Catgeory column", MsgBoxStyle.OkOnly, "CATEGORY")
                     RT6Name_Txt.Focus()
                     Exit Sub
                 End If
@@ -417,9 +417,9 @@ Partial Public Class NewRule_Frm
                     ' Only one Other rule is kept, in row 1 at offsets 4 to 6, not in
                     ' NewRuleRowNum. A non-empty offset 4 in row 1 means one already exists.
                     If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 4).Value <> "" Then
-                        ' Style 3 is Yes/No/Cancel. Both No and Cancel keep the existing Other
-                        ' rule, and the entry stays on the form.
-                        If MsgBox("An Other rule already exists! Would you like to replace it by this rule?", 3, "CATEGORY") = MsgBoxResult.Yes Then
+                        ' Both No and Cancel keep the existing Other rule, and the entry stays
+                        ' on the form.
+                        If MsgBox("An Other rule already exists! Would you like to replace it by this rule?", MsgBoxStyle.YesNoCancel, "CATEGORY") = MsgBoxResult.Yes Then
                             Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 4).Value = "RT6"
                             Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 5).Value = RT6Name_Txt.Text
                             Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value = RT6Desc_Rtx.Text
@@ -443,7 +443,7 @@ Partial Public Class NewRule_Frm
         Exit Sub
 
 SaveFailed:
-        MsgBox("The rule could not be saved. Please check the data and try again!", 0, "CATEGORY")
+        MsgBox("The rule could not be saved. Please check the data and try again!", MsgBoxStyle.OkOnly, "CATEGORY")
     End Sub
 
 #End Region

@@ -361,7 +361,7 @@ debug:
         ElseIf e.KeyCode = Keys.Enter Then
             ' Marking the key handled stops the grid from moving the current cell down a row
             ' before RuleIndex is read.
-            e.Handled = 1
+            e.Handled = True
             RuleIndex = RulesGrid_Dgv.CurrentRow.Index
 
             Dim EditRule_Frm As New NewRule_Frm

@@ -118,7 +118,6 @@ Partial Public Class NewRule_Frm
                 ' Row 1 holds the headers. The category column is left out so it cannot be a rule
                 ' input; with CatColumnPos = 0 no column is skipped.
                 If Not col = CatColumnPos Then RT1Column1_Cbx.Items.Add(Globals.Ribbons.Ribbon1.DataRange.Cells(1, col).value)
-100:
             Next col
         End If
 
@@ -132,7 +131,6 @@ Partial Public Class NewRule_Frm
             RT1Column2_Cbx.Items.Add("")
             For col = 1 To Globals.Ribbons.Ribbon1.DataRange.Columns.Count
                 If Not col = CatColumnPos Then RT1Column2_Cbx.Items.Add(Globals.Ribbons.Ribbon1.DataRange.Cells(1, col).value)
-100:
             Next col
         End If
 
@@ -340,7 +338,7 @@ Partial Public Class NewRule_Frm
         End If
 
         ' Without a chosen colour type there is nothing to read, so the list is left as it was.
-        If RT2ColorType_Cbx.Text = "" Or RT2ColorType_Cbx.Text = "" Then Exit Sub
+        If RT2ColorType_Cbx.Text = "" Then Exit Sub
 
         If Globals.Ribbons.Ribbon1.DataRange IsNot Nothing Then
             RT2ColorSelection_Lvw.Items.Clear()
@@ -382,7 +380,6 @@ Partial Public Class NewRule_Frm
                 RT2ColorSelection_Lvw.Items(intLbxNums).BackColor = Color
                 intLbxNums = intLbxNums + 1
 Nxt:
-100:
             Next row
             'remove duplicates
             For i As Integer = 0 To RT2ColorSelection_Lvw.Items.Count - 2
@@ -425,7 +422,7 @@ Nxt:
 
         ' Low byte (red), middle byte (green), then high byte (blue), written as "R,G,B". 65280
         ' (&HFF00) gives "0,255,0" and 255 gives "255,0,0".
-        lngRed = (ColDec And &HFF&) \ 1
+        lngRed = ColDec And &HFF&
         lngGreen = (ColDec And &HFF00&) \ 256
         lngBlue = ColDec \ 65536
 
@@ -554,7 +551,6 @@ Nxt:
         RT4Condition1_Cbx.SelectedItem = Nothing
         RT4Condition2_Cbx.SelectedItem = Nothing
         RT4Operator_Cbx.SelectedItem = Nothing
-        RT4Operator_Cbx.SelectedItem = Nothing
         RT4ValueCancelFilter_Btn.Visible = False
     End Sub
 
@@ -635,7 +631,6 @@ Nxt:
     Public Function RangeExists(WhatBook As Workbook, WhatSheet As String, Optional WhatRange As String = "A1") As Boolean
         ' Returns True if the specified Range exists; False otherwise.
         On Error Resume Next
-        On Error Resume Next
         Dim rngTest As Range
         ' A missing sheet or a bad address raises an error. Resume Next turns that into a nonzero
         ' Err.Number instead of an exception.
@@ -646,12 +641,11 @@ Nxt:
 
     Function CheckRangeValidity(RangeAddress As String) As Boolean
         On Error GoTo ErrorSub
-        Dim isRange As Boolean = True
         Dim rngTemp As Microsoft.Office.Interop.Excel.Range
         ' An unqualified address resolves against the active sheet; a malformed one throws and
         ' returns False.
         rngTemp = Globals.ThisAddIn.Application.Range(RangeAddress)
-        Return isRange
+        Return True
 ErrorSub:
         Return False
     End Function

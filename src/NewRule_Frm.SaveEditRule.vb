@@ -50,8 +50,7 @@ Partial Public Class NewRule_Frm
             Exit Sub
 10:
 
-            If RT1Column2_Cbx.SelectedItem Is Nothing Then
-            Else
+            If RT1Column2_Cbx.SelectedItem IsNot Nothing Then
                 ' Index 0 counts as no second column, so a condition and values for column 2 are
                 ' required only for a later item.
                 If RT1Column2_Cbx.SelectedIndex <> 0 Then
@@ -95,8 +94,7 @@ Partial Public Class NewRule_Frm
 
                 ' The fields at +6 to +9 are written whenever any second column item is selected,
                 ' index 0 included. The index 0 exemption applies only to the checks above.
-                If RT1Column2_Cbx.SelectedItem Is Nothing = True Then
-                Else
+                If RT1Column2_Cbx.SelectedItem IsNot Nothing Then
                     ' An unchecked And button stores "Or".
                     If RT1And_Rtn.Checked = True Then
                         Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value = "And"
@@ -141,7 +139,7 @@ Partial Public Class NewRule_Frm
                 MsgBox("Please select the condition related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                 Exit Sub
             End If
-            Dim ColorCode As Excel.XlColorIndex
+            Dim ColorCode As Integer
             For ColorNum = 0 To RT2ColorSelection_Lvw.Items.Count - 1
                 If RT2ColorSelection_Lvw.Items(ColorNum).Checked = True Then
                     GoTo 20
@@ -166,8 +164,7 @@ Partial Public Class NewRule_Frm
                 For ColorNum = 0 To RT2ColorSelection_Lvw.Items.Count - 1
                     If RT2ColorSelection_Lvw.Items(ColorNum).Checked = True Then
                         ' ToWin32 packs the colour as red + green*256 + blue*65536, so pure red
-                        ' gives 255. Held in an XlColorIndex variable, such a value matches no
-                        ' named member, so ToString writes it as digits.
+                        ' gives 255.
                         ColorCode = System.Drawing.ColorTranslator.ToWin32(RT2ColorSelection_Lvw.Items(ColorNum).BackColor)
                         Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value = _
                             Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value & "," & _
@@ -197,8 +194,7 @@ Partial Public Class NewRule_Frm
                 Exit Sub
             End If
 
-            If RT3Column2_Cbx.SelectedItem Is Nothing Then
-            Else
+            If RT3Column2_Cbx.SelectedItem IsNot Nothing Then
                 If RT3Column2_Cbx.SelectedIndex <> 0 Then
                     If RT3Condition2_Cbx.SelectedItem = Nothing Then
                         MsgBox("Please select column 2 condition related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
@@ -219,7 +215,7 @@ Partial Public Class NewRule_Frm
                 Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 4).Value = RT3Condition1_Cbx.Text
                 Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 5).Value = RT3Value1_Txt.Text
 
-                If RT3Column2_Cbx.SelectedItem Is Nothing = False Then
+                If RT3Column2_Cbx.SelectedItem IsNot Nothing Then
                     If RT3And_Rbn.Checked = True Then
                         Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value = "And"
                     Else
@@ -304,7 +300,7 @@ Partial Public Class NewRule_Frm
             ' When the first item of the condition list is chosen, a second condition is required,
             ' plus a column 2 name or a value depending on which button is checked.
             If RT5Condition1_Cbx.SelectedIndex = 0 Then
-                If RT5Condition2_Cbx.SelectedItem Is Nothing = False Then
+                If RT5Condition2_Cbx.SelectedItem IsNot Nothing Then
                     If RT5Column2_Rbt.Checked Then
                         If RT5Column2_Cbx.SelectedItem = Nothing Then
                             MsgBox("Please select column 2 name related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
@@ -386,7 +382,7 @@ Partial Public Class NewRule_Frm
                 ' With a second condition, +4 holds it and +5/+6 hold either "Column2" and the
                 ' column name, or "Value" and the typed value. Otherwise +4 holds the first
                 ' condition.
-                If RT5Condition2_Cbx.SelectedItem Is Nothing = False Then
+                If RT5Condition2_Cbx.SelectedItem IsNot Nothing Then
                     Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 4).Value = RT5Condition2_Cbx.Text
                     If RT5Column2_Rbt.Checked = True Then
                         Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 5).Value = "Column2"

@@ -61,9 +61,7 @@ Partial Public Class NewRule_Frm
 
             If Not RT1Column2_Cbx.SelectedItem Is Nothing Then
                 ' Index 0 of the column 2 box skips the column 2 checks.
-                If RT1Column2_Cbx.SelectedIndex = 0 Then
-
-                Else
+                If RT1Column2_Cbx.SelectedIndex <> 0 Then
                     If RT1Condition2_Cbx.SelectedItem = Nothing Then
                         MsgBox("Please select column 2 condition related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                         Exit Sub
@@ -160,17 +158,15 @@ Partial Public Class NewRule_Frm
                     Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 5).Value = RT2Condition_Cbx.Text
                     For i As Integer = 0 To RT2ColorSelection_Lvw.Items.Count - 1 Step 1
                         If RT2ColorSelection_Lvw.Items.Item(i).Checked = True Then
-                            Dim index As Excel.XlColorIndex
+                            Dim ColorCode As Integer
                             ' ToWin32 packs the color as red + green*256 + blue*65536. This is the
                             ' same layout Excel uses for its Color properties. Pure red (255,0,0)
-                            ' gives 255, and pure blue gives 16711680. The result is never
-                            ' negative, so ToString on the XlColorIndex variable yields the number
-                            ' rather than an enum name.
-                            index = ColorTranslator.ToWin32(RT2ColorSelection_Lvw.Items.Item(i).BackColor)
+                            ' gives 255, and pure blue gives 16711680.
+                            ColorCode = ColorTranslator.ToWin32(RT2ColorSelection_Lvw.Items.Item(i).BackColor)
 
                             ' A comma is added before every color, including the first. The stored
                             ' list therefore starts with a comma, for example ",255,16711680".
-                            Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value = Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value & "," & index.ToString
+                            Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value = Globals.Ribbons.Ribbon1.SettingsSheet.Cells(NewRuleRowNum, Globals.Ribbons.Ribbon1.CategorySheetIndex + 6).Value & "," & ColorCode.ToString
                         End If
                     Next
                 End If
@@ -200,8 +196,7 @@ Partial Public Class NewRule_Frm
             End If
 
             If Not RT3Column2_Cbx.SelectedItem Is Nothing Then
-                If RT3Column2_Cbx.SelectedIndex = 0 Then
-                Else
+                If RT3Column2_Cbx.SelectedIndex <> 0 Then
                     If RT3Condition2_Cbx.SelectedItem = Nothing Then
                         MsgBox("Please select column 2 condition related to this rule!", MsgBoxStyle.OkOnly, "CATEGORY")
                         Exit Sub

@@ -41,7 +41,7 @@ Partial Public Class NewRule_Frm
                 e.Handled = False
             Else
                 If TmpTbx.SelectionStart = 1 Then
-                    If IsNumeric(TmpTbx.Text) AndAlso CDbl(Mid$(TmpTbx.Text, 1)) = 0 Then
+                    If IsNumeric(TmpTbx.Text) AndAlso CDbl(TmpTbx.Text) = 0 Then
                         e.Handled = True
                     End If
                 ElseIf TmpTbx.SelectionStart = 2 Then
@@ -206,7 +206,7 @@ Partial Public Class NewRule_Frm
                     e.Handled = False
                 Else
                     If TmpTbx.SelectionStart = 1 Then
-                        If CDbl(Mid$(TmpTbx.Text, 1)) = 0 Then
+                        If CDbl(TmpTbx.Text) = 0 Then
                             e.Handled = True
                         End If
                     ElseIf TmpTbx.SelectionStart = 2 Then
@@ -269,7 +269,7 @@ Partial Public Class NewRule_Frm
                     e.Handled = False
                 Else
                     If TmpTbx.SelectionStart = 1 Then
-                        If CDbl(Mid$(TmpTbx.Text, 1)) = 0 Then
+                        If CDbl(TmpTbx.Text) = 0 Then
                             e.Handled = True
                         End If
                     ElseIf TmpTbx.SelectionStart = 2 Then
@@ -333,7 +333,7 @@ Partial Public Class NewRule_Frm
                     e.Handled = False
                 Else
                     If TmpTbx.SelectionStart = 1 Then
-                        If CDbl(Mid$(TmpTbx.Text, 1)) = 0 Then
+                        If CDbl(TmpTbx.Text) = 0 Then
                             e.Handled = True
                         End If
                     ElseIf TmpTbx.SelectionStart = 2 Then
@@ -382,7 +382,7 @@ Partial Public Class NewRule_Frm
                     e.Handled = False
                 Else
                     If TmpTbx.SelectionStart = 1 Then
-                        If CDbl(Mid$(TmpTbx.Text, 1)) = 0 Then
+                        If CDbl(TmpTbx.Text) = 0 Then
                             e.Handled = True
                         End If
                     End If

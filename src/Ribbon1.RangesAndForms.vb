@@ -39,7 +39,6 @@ Partial Public Class Ribbon1
             End If
         Next
 
-100:
         If Globals.Ribbons.Ribbon1.SettingsSheetExists Then
             ' Row 1 of the settings sheet holds one 11-column block per worksheet: column i is the
             ' sheet code name, i+1 the data range address, i+2 the text of the column range's
@@ -59,7 +58,6 @@ Partial Public Class Ribbon1
                     Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex + 3).Value = ""
                 End If
             End If
-200:
             If Not SheetCodeNameInSettings = "" Then
                 If SheetCodeName = SheetCodeNameInSettings Then
 
@@ -102,7 +100,6 @@ Partial Public Class Ribbon1
                         Exit For
                     End If
                 Next
-300:
             End If
         Else
             ' With no settings sheet in this workbook, ranges left over from another workbook are
@@ -130,7 +127,6 @@ Partial Public Class Ribbon1
                 Exit For
             End If
         Next
-100:
         If Not Globals.Ribbons.Ribbon1.SettingsSheet Is Nothing Then
             For i = 1 To 1000 Step 11
                 If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, i).Value = SheetCodeName Then
@@ -140,7 +136,6 @@ Partial Public Class Ribbon1
                 End If
 
             Next
-200:
             If Not SheetCodeNameInSettings = "" Then
                 If SheetCodeName = SheetCodeNameInSettings Then
                     ' An address with no sheet part resolves against the active sheet.
@@ -152,7 +147,6 @@ Partial Public Class Ribbon1
                             Exit For
                         End If
                     Next
-300:
                 End If
             Else
                 Globals.Ribbons.Ribbon1.DataRange = Nothing
@@ -178,7 +172,6 @@ Partial Public Class Ribbon1
                 End If
             Next
 
-100:
             If SheetCodeName <> "" Then
                 If SheetCodeName = Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, Globals.Ribbons.Ribbon1.CategorySheetIndex).Value Then
                     Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.Range(Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, CategorySheetIndex + 1).Value)
@@ -192,7 +185,6 @@ Partial Public Class Ribbon1
                             Exit For
                         End If
                     Next
-200:
                     Globals.Ribbons.Ribbon1.DataRange = CType(Globals.ThisAddIn.Application.InputBox("Please select Data Range", "CATEGORY", Type:=8), Excel.Range)
                 End If
             End If

@@ -256,8 +256,6 @@ Partial Public Class Ribbon1
             End If
         Next
 
-100:
-
         ' The first column of each block in row 1 is searched for the code name. On a match, that
         ' column becomes CategorySheetIndex and the jump skips the free-block search below.
         If (Globals.Ribbons.Ribbon1.SettingsSheet Is Nothing) <> True Then
@@ -297,7 +295,6 @@ Partial Public Class Ribbon1
 
         If IsNothing(ColumnRange) Then Exit Function
 
-        On Error Resume Next
         Dim rangeAddress As String = ColumnRange.Address(ReferenceStyle:=XlReferenceStyle.xlA1)
         Select Case Err.Number
             Case 424

@@ -124,8 +124,7 @@ Partial Public Class RulesManager_Frm
         ' Show the dialog.
         Me.BeginInvoke(New MethodInvoker(AddressOf delayedHide))
 
-        If myDialog.ShowDialog() = DialogResult.OK Then
-        End If
+        myDialog.ShowDialog()
 
     End Sub
 

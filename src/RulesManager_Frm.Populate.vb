@@ -94,7 +94,7 @@ Partial Public Class RulesManager_Frm
         Me.Close()
         Exit Sub
 PopulateDataRange:
-        If DataRange_Txt.Text <> Globals.Ribbons.Ribbon1.DataRange.Address.ToString Then
+        If DataRange_Txt.Text <> Globals.Ribbons.Ribbon1.DataRange.Address Then
             MsgBox("Please enter a valid excel range!", MsgBoxStyle.OkCancel, "CATEGORY")
         End If
     End Sub

@@ -91,8 +91,7 @@ Partial Public Class RulesManager_Frm
             ' The posted call runs once ShowDialog's modal loop is pumping messages, so this form
             ' hides only after the edit dialog is up.
             BeginInvoke(New MethodInvoker(AddressOf delayedHide))
-            If EditRule_Frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            End If
+            EditRule_Frm.ShowDialog()
             EditRule_Frm.Dispose()
         End If
     End Sub
@@ -131,7 +130,6 @@ Partial Public Class RulesManager_Frm
                 End If
             Next Row
 
-100:
             ' BlankRow is zero only until a blank row has been found. A row never moves down into
             ' a blank row below it.
             If BlankRow > 0 And BlankRow < RuleRow Then
@@ -202,8 +200,7 @@ Partial Public Class RulesManager_Frm
         Dim TempRuleList As New Dictionary(Of Integer, String)
         Dim IndexCounter As Integer = 0
 
-        If Globals.Ribbons.Ribbon1.SettingsSheet Is Nothing Then
-        Else
+        If Globals.Ribbons.Ribbon1.SettingsSheet IsNot Nothing Then
             ' Row 0 is already at the top, and the Other rule (row 1 of the block) does not move.
             ' Otherwise the rule on sheet row RuleIndex+2 swaps with the one above it, e.g.
             ' RuleIndex 3 swaps sheet rows 5 and 4.
@@ -239,8 +236,7 @@ Partial Public Class RulesManager_Frm
         Dim TempRuleList As New Dictionary(Of Integer, String)
         Dim IndexCounter As Integer = 0
 
-        If Globals.Ribbons.Ribbon1.SettingsSheet Is Nothing Then
-        Else
+        If Globals.Ribbons.Ribbon1.SettingsSheet IsNot Nothing Then
             ' The last stored rule cannot move down, neither into nor past the Other rule, which is
             ' listed last. Otherwise rows RuleIndex+2 and RuleIndex+3 swap the same way as in RuleUp.
             If Not (RuleIndex >= RulesGrid_Dgv.Rows.Count - 1 OrElse RulesGrid_Dgv(1, RuleIndex + 1).Value = "Other") Then
@@ -304,7 +300,7 @@ Partial Public Class RulesManager_Frm
 debug:
         ' The message appears only when the typed address differs from the stored DataRange
         ' address.
-        If DataRange_Txt.Text <> Globals.Ribbons.Ribbon1.DataRange.Address.ToString Then
+        If DataRange_Txt.Text <> Globals.Ribbons.Ribbon1.DataRange.Address Then
             MsgBox("Please enter a valid excel range!", MsgBoxStyle.OkCancel, Title:="CATEGORY")
         End If
     End Sub
@@ -374,8 +370,7 @@ debug:
             EditRule_Frm.EditMode = True
             EditRule_Frm.RulesList_Lvw.Enabled = False
             BeginInvoke(New MethodInvoker(AddressOf delayedHide))
-            If EditRule_Frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            End If
+            EditRule_Frm.ShowDialog()
             EditRule_Frm.Dispose()
         End If
     End Sub

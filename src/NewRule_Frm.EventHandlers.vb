@@ -231,8 +231,8 @@ Partial Public Class NewRule_Frm
 
     Private Sub RT5LookupRange_Btn_Click(sender As Object, e As EventArgs) Handles RT5LookupRange_Btn.Click
         ' Cancelling the InputBox returns False instead of a range, so a following line fails and
-        ' control jumps to hide, which shows the form again instead of leaving it hidden.
-        On Error GoTo hide
+        ' control jumps to ShowForm, which shows the form again instead of leaving it hidden.
+        On Error GoTo ShowForm
         If LookupRange Is Nothing Then
             ' Posted rather than called, so delayedHide runs from the message queue after this
             ' handler has gone on to open the InputBox.
@@ -306,7 +306,7 @@ Partial Public Class NewRule_Frm
 
         Exit Sub
 
-hide:
+ShowForm:
         Me.Show()
 
     End Sub

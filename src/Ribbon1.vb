@@ -258,7 +258,7 @@ Partial Public Class Ribbon1
 
         ' The first column of each block in row 1 is searched for the code name. On a match, that
         ' column becomes CategorySheetIndex and the jump skips the free-block search below.
-        If (Globals.Ribbons.Ribbon1.SettingsSheet Is Nothing) <> True Then
+        If Globals.Ribbons.Ribbon1.SettingsSheet IsNot Nothing Then
             For i As Integer = 1 To 1000 Step 11
 
                 If Globals.Ribbons.Ribbon1.SettingsSheet.Cells(1, i).Value = SheetCodeName Then

@@ -68,7 +68,7 @@ Partial Public Class RulesManager_Frm
     Private Sub Ok_Btn_Click(sender As Object, e As EventArgs) Handles Ok_Btn.Click
         ' Any error in the three steps below jumps to the handler, so the form stays open. The
         ' message shows only when the textbox no longer matches the stored range.
-        On Error GoTo PopulateDataRange
+        On Error GoTo InvalidRange
         ' Apply_Btn is enabled at the end of PopulateGrid. While it is disabled, this button
         ' just closes the form.
         If Apply_Btn.Enabled = True Then
@@ -93,7 +93,7 @@ Partial Public Class RulesManager_Frm
         End If
         Me.Close()
         Exit Sub
-PopulateDataRange:
+InvalidRange:
         If DataRange_Txt.Text <> Globals.Ribbons.Ribbon1.DataRange.Address Then
             MsgBox("Please enter a valid excel range!", MsgBoxStyle.OkCancel, "CATEGORY")
         End If
@@ -143,7 +143,7 @@ PopulateDataRange:
     End Sub
 
     Private Sub DataRange_Txt_Enter(sender As Object, e As EventArgs) Handles DataRange_Txt.Enter
-        On Error GoTo PopulateDataRange
+        On Error GoTo ShowForm
         Dim OldDataRange As Excel.Range = Globals.Ribbons.Ribbon1.DataRange
         'Checks if DataRange is defined and retains the range if existing.
         If Globals.Ribbons.Ribbon1.DataRange IsNot Nothing Then
@@ -151,7 +151,7 @@ PopulateDataRange:
             ' here, so it does not run before the InputBox call below starts.
             Me.BeginInvoke(New MethodInvoker(AddressOf delayedHide))
             ' Type 8 makes the input box return a Range. Cancel returns False instead, and the
-            ' error that follows jumps to PopulateDataRange.
+            ' error that follows jumps to ShowForm.
             Globals.Ribbons.Ribbon1.DataRange = Globals.ThisAddIn.Application.InputBox _
             ("Please select Data Range", "CATEGORY", Globals.Ribbons.Ribbon1.DataRange.Address, , , , , 8)
         Else
@@ -161,7 +161,7 @@ PopulateDataRange:
         End If
 
         If Globals.Ribbons.Ribbon1.DataRange Is Nothing Then
-            GoTo PopulateDataRange
+            GoTo ShowForm
         Else
             Dim nCols As Integer = Globals.Ribbons.Ribbon1.DataRange.Columns.Count
             For colCyc = 1 To nCols
@@ -171,7 +171,7 @@ PopulateDataRange:
                 If CStr(Globals.Ribbons.Ribbon1.DataRange.Cells(1, colCyc).Value) = "" Then
                     MsgBox("Data Range should be organized And have labeled columns. Please check the data And try again!", MsgBoxStyle.OkOnly, "CATEGORY")
                     Globals.Ribbons.Ribbon1.DataRange = OldDataRange
-                    GoTo PopulateDataRange
+                    GoTo ShowForm
                 End If
             Next
             If Globals.Ribbons.Ribbon1.DataRange.Address <> "" Then
@@ -186,7 +186,7 @@ PopulateDataRange:
                 PopulateColumnsList()
             End If
         End If
-PopulateDataRange:
+ShowForm:
         ' This is reached on success, on a failed header check and on any error, so the form
         ' is shown again in every case.
         MyBase.Show()

@@ -271,7 +271,7 @@ Partial Public Class RulesManager_Frm
     End Sub
 
     Private Sub Apply_Btn_Click(sender As Object, e As EventArgs) Handles Apply_Btn.Click
-        On Error GoTo debug
+        On Error GoTo InvalidRange
 
         If CategoryName_Txt.Text = "" Then
             MsgBox("Please Enter Category Column header!", MsgBoxStyle.OkCancel, Title:="CATEGORY")
@@ -297,7 +297,7 @@ Partial Public Class RulesManager_Frm
 
         Exit Sub
 
-debug:
+InvalidRange:
         ' The message appears only when the typed address differs from the stored DataRange
         ' address.
         If DataRange_Txt.Text <> Globals.Ribbons.Ribbon1.DataRange.Address Then

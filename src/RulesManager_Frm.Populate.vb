@@ -30,7 +30,7 @@ Partial Public Class RulesManager_Frm
             ' on the form can also be handled during these calls.
             Application.DoEvents()
             'Update Rule Progress Label
-            RuleProgress_Lbl.Text = "Rule " & CStr(CurrentRule)
+            RuleProgress_Lbl.Text = "Rule " & CurrentRule
             'Refresh Rule Progress Bar
             RuleProgress_Prb.Refresh()
             'Update Overall Progress bar

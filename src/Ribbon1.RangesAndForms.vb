@@ -21,8 +21,8 @@ Partial Public Class Ribbon1
         EnsureCodeName(Globals.Ribbons.Ribbon1.ActvWorkbook)
         ' The code name is the key because it stays the same when the user renames the tab.
         SheetCodeName = Globals.Ribbons.Ribbon1.ActvWorkbook.Sheets(Globals.Ribbons.Ribbon1.ActiveSheetIndex).CodeName
-        ' A backup kept from another sheet's run is nothing of this sheet's to undo.
-        If Globals.Ribbons.Ribbon1.LastSheetCodeName <> SheetCodeName Then
+        ' A backup kept from another sheet's run, in this book or another, is nothing of this sheet's to undo.
+        If Globals.Ribbons.Ribbon1.LastSheetCodeName <> SheetCodeName OrElse Globals.Ribbons.Ribbon1.LastWorkbookName <> Globals.Ribbons.Ribbon1.ActvWorkbook.Name Then
             Globals.Ribbons.Ribbon1.Undo_Btn.Enabled = False
             Globals.Ribbons.Ribbon1.Redo_Btn.Enabled = False
         End If

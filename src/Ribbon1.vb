@@ -22,6 +22,7 @@ Partial Public Class Ribbon1
     Public CustomName As String
     Public CustomValue As String
     Public LastSheetCodeName As String
+    Public LastWorkbookName As String
     ''' <summary>
     ''' This is column 1, the first settings block.
     ''' </summary>

@@ -113,6 +113,7 @@ Partial Public Class RulesManager_Frm
 
         ' Undo reads the backup by key row - 2, from row 2 of the category column.
         Globals.Ribbons.Ribbon1.LastSheetCodeName = Globals.Ribbons.Ribbon1.SheetCodeName
+        Globals.Ribbons.Ribbon1.LastWorkbookName = Globals.Ribbons.Ribbon1.ActvWorkbook.Name
         Globals.Ribbons.Ribbon1.CatColBackup.Clear()
         For Curr = 2 To Globals.Ribbons.Ribbon1.ColumnRange.Rows.Count
             Globals.Ribbons.Ribbon1.CatColBackup.Add(CStr(Curr - 2), CellText(Globals.Ribbons.Ribbon1.ColumnRange.Cells(Curr, 1).Value))

@@ -103,6 +103,20 @@ Public Class RulesTests
         Assert.False(s.Button("Undo_Btn").Enabled)
         s.Click("Undo_Btn")
         Assert.Equal("Group,Fruit A,,,", String.Join(",", s.Column("F", 5)))
+
+        ' A run in another book whose sheet has the same code name, then Manage Rules on the first.
+        s.App.Workbooks.Add()
+        Assert.Equal(first.CodeName, s.Sheet.CodeName)
+        Session.Fill(s.Sheet, {New Object() {"Item"}, New Object() {"p"}, New Object() {"q"}})
+        s.AddCategoryColumn("A1:A3", "Type")
+        s.OtherRule("All")
+        s.Manage(Sub(f) f.Close())
+        Assert.True(s.Button("Undo_Btn").Enabled)
+        first.Activate()
+        s.Manage(Sub(f) f.Close())
+        Assert.False(s.Button("Undo_Btn").Enabled)
+        s.Click("Undo_Btn")
+        Assert.Equal("Group,Fruit A,,,", String.Join(",", s.Column("F", 5)))
     End Sub
 
     <Fact>
